@@ -576,6 +576,11 @@ Partial Public Class frmMain
     RemoveHandler gdcPreviewPanel.MouseEnter, AddressOf gdcPreviewPanel_MouseEnter
   End Sub
 
+  Private Sub gdcPreviewPanel_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gdcPreviewPanel.MouseDown
+    ' The start is set back by the current rotation, so a new drag goes on from where the last ended.
+    If e.Button = Windows.Forms.MouseButtons.Left Then MouseStart = New Point(e.X - gdcPreviewPanel.CurrentRotation.X, e.Y - gdcPreviewPanel.CurrentRotation.Y)
+  End Sub
+
   Private Sub gdcPreviewPanel_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gdcPreviewPanel.MouseMove
     If gdcPreviewPanel.Capture Then
       ' The drag offset from MouseStart is clamped to ±300 px horizontally and ±80 px vertically,
@@ -642,7 +647,7 @@ Partial Public Class frmMain
   End Sub
 
   Public Sub ShowTextureFileDialog()
-    SkyrimMeshPath = Nothing
+    SkyrimTexturePath = Nothing
     ofdLoad.AutoUpgradeEnabled = True
     ofdLoad.DefaultExt = ".bsa"
     ofdLoad.InitialDirectory = SkyrimInstalledPath & "Data\"

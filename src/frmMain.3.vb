@@ -3,7 +3,7 @@ Partial Public Class frmMain
 
 #Region "Form Event Handlers"
 
-    Private Sub frmMain_Load(sender As Object, e As EventArgs)
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.SkyrimIcon
 
         With Me.CreateGraphics
@@ -321,7 +321,7 @@ Partial Public Class frmMain
                 ' The face mesh goes under a fixed folder tree beside the chosen .esp. It is named
                 ' by the record ID as eight lowercase hex digits, so ID &H1A2B becomes
                 ' "00001a2b.nif".
-                FileDir = sfdSave.FileName.Remove(sfdSave.FileName.LastIndexOf("\")) & "\meshes\actors\character\facegendata\facegeom\skyrim.esm\"
+                FileDir = sfdSave.FileName.Remove(sfdSave.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\meshes\actors\character\facegendata\facegeom\skyrim.esm\"
                 IO.Directory.CreateDirectory(FileDir)
 
                 NifFile.WriteNif(Nif, FileDir & Record.ID.ToString("x8") & ".nif")

@@ -15,8 +15,8 @@ Partial Public Class frmMain
                         ' trailing backslash. For example, "C:\Games\Skyrim\Data\Skyrim.esm"
                         ' becomes "C:\Games\Skyrim\Data" and then "C:\Games\Skyrim\". The master
                         ' file must therefore sit one folder below the install root.
-                        SkyrimInstalledPath = ofdLoad.FileName.Remove(ofdLoad.FileName.LastIndexOf("\"))
-                        SkyrimInstalledPath = SkyrimInstalledPath.Remove(SkyrimInstalledPath.LastIndexOf("\") + 1)
+                        SkyrimInstalledPath = ofdLoad.FileName.Remove(ofdLoad.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
+                        SkyrimInstalledPath = SkyrimInstalledPath.Remove(SkyrimInstalledPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
 
                         ' Data\Strings\ must exist under the derived root, or Directory.GetFiles
                         ' throws.
@@ -27,7 +27,7 @@ Partial Public Class frmMain
                         ' several language files are present, the first one GetFiles returns is
                         ' taken.
                         For FileIndex As Integer = 0 To StringsFiles.Length - 1
-                            TempString = StringsFiles(FileIndex).Substring(StringsFiles(FileIndex).LastIndexOf("\") + 1).ToLower
+                            TempString = StringsFiles(FileIndex).Substring(StringsFiles(FileIndex).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
                             If TempString.StartsWith("skyrim_") And TempString.EndsWith(".strings") Then
                                 SkyrimStringsPath = StringsFiles(FileIndex)
                                 Exit For

@@ -98,7 +98,7 @@ Partial Public Class frmMain
                     For Each item In IO.Directory.GetFiles(SkyrimInstalledPath & "Data\Strings\")
                         ' The match ignores case, and the first skyrim_*.strings file found wins.
                         ' GetFiles gives no guaranteed order.
-                        Dim Tester As String = item.Substring(item.LastIndexOf("\") + 1).ToLower
+                        Dim Tester As String = item.Substring(item.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
                         If Tester.StartsWith("skyrim_") And Tester.EndsWith(".strings") Then
                             SkyrimStringsPath = item
                             Exit For

@@ -22,6 +22,23 @@ Namespace WinFormsGraphicsDevice
         Public CurrentRotation As System.Drawing.Point
 
         ''' <summary>
+        ''' The camera stands 60 units in front of the face (+Y), Z up, looking at the origin, where
+        ''' the head parts are moved to; the light is in front of the face and above it.
+        ''' </summary>
+        Protected Overrides Sub Initialize()
+            Content = New ContentManager(Services, "Content")
+            Settings = New DeviceSettings
+            Settings.World = Matrix.Identity
+            Settings.Camera = New clsXNACamera(GraphicsDevice, New Vector3(0, 60, 0), Vector3.Zero, Vector3.UnitZ)
+            Settings.AmbientIntensity = 0.3F
+            Settings.AmbientColor = New Vector4(1, 1, 1, 1)
+            Settings.LightPosition = New Vector3(0, 100, 60)
+            Settings.LightIntensity = 0.8F
+            Settings.LightColor = New Vector4(1, 1, 1, 1)
+            BackgroundColor = New Color(64, 64, 64)
+        End Sub
+
+        ''' <summary>
         ''' Parts are drawn in a fixed order: mouth, head, then markings, brows, eyes, facial hair
         ''' and hair, so every overlay part is drawn after the head it sits on.
         ''' </summary>
@@ -114,7 +131,7 @@ Namespace WinFormsGraphicsDevice
             Result.Parameters("LightIntensity").SetValue(Settings.LightIntensity)
             Result.Parameters("LightColor").SetValue(Settings.LightColor)
             Result.Parameters("AmbientIntensity").SetValue(Settings.AmbientIntensity)
-            Result.Parameters("AmbientColor").SetValue(Settings.AmbientIntensity)
+            Result.Parameters("AmbientColor").SetValue(Settings.AmbientColor)
             ' The shader file must contain a technique named "Default" and every parameter named
             ' here, or the lookups fail.
             Result.CurrentTechnique = Result.Techniques("Default")

@@ -346,4 +346,7 @@ Namespace clsTES5Mod
             Return Nothing
         End Function
     End Class
+    Public Enum HDPTTypes
+        FacialHair = 4
+    End Enum
 End Namespace

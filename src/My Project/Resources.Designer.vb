@@ -1,0 +1,32 @@
+Namespace My.Resources
+
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("Skyrim_NPC_Editor.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property SkyrimIcon() As System.Drawing.Icon
+            Get
+                Return CType(ResourceManager.GetObject("SkyrimIcon"), System.Drawing.Icon)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SkyrimLogo() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("SkyrimLogo"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
