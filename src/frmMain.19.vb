@@ -102,10 +102,11 @@ Partial Public Class frmMain
         SetEditedField(Record, "NAM6", CSng(nudInfoScale.Value))
         SetEditedField(Record, "NAM7", CSng(nudAWeight.Value))
 
-        ' Each slider's value / 100, negated where SetCurrentNPCInputUIs negates it.
+        ' Each slider's value / 100, negated where SetCurrentNPCInputUIs negates it (in whole
+        ' numbers first, so a slider at 0 gives 0, not -0).
         Dim NAM9() As Byte = GetEditedBytes(Record, "NAM9", 76)
         Dim Sliders() As TrackBar = {tkbANoseLongShort, tkbANoseUpDown, tkbAJawUpDown, tkbAJawNarrowWide, tkbAJawForwardBack, tkbACheeksUpDown, tkbACheeksInOut, tkbAEyesUpDown, tkbAEyesInOut, tkbABrowsUpDown, tkbABrowsInOut, tkbABrowsForwardBack, tkbALipsUpDown, tkbALipsInOut, tkbAChinWideThin, tkbAChinUpDown, tkbAOverbiteUnderbite, tkbAEyesForwardBack}
-        Dim Signs() As Single = {-1, -1, 1, 1, -1, -1, 1, -1, 1, -1, 1, -1, -1, 1, -1, 1, 1, -1}
+        Dim Signs() As Integer = {-1, -1, 1, 1, -1, -1, 1, -1, 1, -1, 1, -1, -1, 1, -1, 1, 1, -1}
         For i = 0 To 17
             BitConverter.GetBytes(CSng(Signs(i) * Sliders(i).Value / 100)).CopyTo(NAM9, i * 4)
         Next
