@@ -46,8 +46,6 @@ Public Class clsSkyrimModel
         If OldNPCMap <> "" Then
             ModelStructure.HeadStructure.ShaderTexture.Textures(6) = OldNPCMap
         End If
-        ' The meshes built here have textures but no vertex buffer; UpdateVertices must run
-        ' before the first Draw.
         UpdateHead()
         UpdateMarks()
         UpdateBrows()
@@ -83,8 +81,7 @@ Public Class clsSkyrimModel
         End If
     End Sub
     ''' <summary>
-    ''' Rebuilds the hair meshes from scratch, so any vertex buffers they held are gone until
-    ''' UpdateVertices runs again.
+    ''' Rebuilds the hair meshes from scratch, each with a new vertex buffer.
     ''' </summary>
     Public Sub UpdateHair()
         HairPartMeshes.Clear()
@@ -197,6 +194,7 @@ Partial Public Class clsMesh
             MeshStructure.ShaderTexture.Textures(6) = OldNPCMap
         End If
         LoadMaps(IgnoreSkin)
+        UpdateVertices()
     End Sub
     Public Sub New()
 

@@ -75,6 +75,11 @@ Public Class Install
         Return Root
     End Function
 
+    ' Run as a program: writes and registers the install in the folder that the command line names.
+    Public Shared Sub Main(Args As String())
+        Console.WriteLine(Create(Args(0)))
+    End Sub
+
     Public Shared Sub Unregister()
         Registry.LocalMachine.DeleteSubKeyTree("Software\Bethesda Softworks\Skyrim", False)
     End Sub
@@ -285,7 +290,7 @@ Public Class Install
         G.Add(EsmFile.Group("HDPT", HDPTs.ToArray))
 
         ' Hair colours: CNAM r, g, b, unused; the feather colour is for Argonians only.
-        G.Add(EsmFile.Group("CLFM", Colour(&H401, "HairColor04HoneyBlond", 200, 160, 90), Colour(&H402, "HairColor11Black", 20, 18, 16),
+        G.Add(EsmFile.Group("CLFM", Colour(&H401, "HairColor04HoneyBlond", 110, 85, 45), Colour(&H402, "HairColor11Black", 20, 18, 16),
                             Colour(&H403, "FeatherColorBlack", 10, 10, 10)))
         G.Add(EsmFile.Group("RACE", Generic("RACE", &H501, "NordRace"), Generic("RACE", &H502, "AlduinRace")))
         G.Add(EsmFile.Group("FACT", Generic("FACT", &H601, "CrimeFactionWhiterun"), Generic("FACT", &H602, "TownWhiterunFaction"), Generic("FACT", &H603, "JobMerchantFaction")))
