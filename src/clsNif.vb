@@ -101,7 +101,8 @@ Public Class clsNif
     ''' Reads a face mesh into HeadStructure: the root, its bone nodes, the parts root (the
     ''' root's child named BSFaceGenNiNodeSkinned) and each shape under it as a part, sorted by
     ''' the type of the head part of the shape's name (1 face, 2 eyes, 3 hair, 4 facial hair, 5
-    ''' marks, 6 brows, any other the mouth).
+    ''' marks, 6 brows, any other the mouth); hair and facial hair get their draw rank as
+    ''' GetHDPTStructure gives it, so the hair colour reaches them.
     ''' </summary>
     Public Sub ReadHeadStructure()
 
@@ -135,8 +136,10 @@ Public Class clsNif
                 Case 2
                     HeadStructure.EyesPartsStructure.Add(Part)
                 Case 3
+                    Part.DrawRank = frmMain.GetHairDrawRank(HDPT.NifPath)
                     HeadStructure.HairPartsStructure.Add(Part)
                 Case 4
+                    Part.DrawRank = frmMain.GetFacialHairDrawRank(HDPT.NifPath)
                     HeadStructure.FacialHairPartsStructure.Add(Part)
                 Case 5
                     HeadStructure.MarksPartsStructure.Add(Part)

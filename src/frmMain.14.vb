@@ -176,7 +176,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
-                                    ListCheck = HairList(FLIndex).ToLower
+                                    ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -198,7 +198,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
-                                    ListCheck = HairList(FLIndex).ToLower
+                                    ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -217,7 +217,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
-                                    ListCheck = HairList(FLIndex).ToLower
+                                    ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
-                                    ListCheck = HairList(FLIndex).ToLower
+                                    ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -254,7 +254,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To FacialHairList.Length - 1
-                                    ListCheck = FacialHairList(FLIndex).ToLower
+                                    ListCheck = FacialHairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -270,7 +270,7 @@ Partial Public Class frmMain
                                 Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To FacialHairList.Length - 1
-                                    ListCheck = FacialHairList(FLIndex).ToLower
+                                    ListCheck = FacialHairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If ListCheck.Contains(EditorID) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
@@ -383,7 +383,7 @@ Partial Public Class frmMain
                         Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
-                            ListCheck = HairList(FLIndex).ToLower
+                            ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                             If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
@@ -402,7 +402,7 @@ Partial Public Class frmMain
                         Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
-                            ListCheck = HairList(FLIndex).ToLower
+                            ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                             If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
@@ -418,7 +418,7 @@ Partial Public Class frmMain
                         Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
-                            ListCheck = HairList(FLIndex).ToLower
+                            ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                             If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
@@ -432,7 +432,7 @@ Partial Public Class frmMain
                         Dim EditorID As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
-                            ListCheck = HairList(FLIndex).ToLower
+                            ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                             If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else

@@ -117,7 +117,7 @@ Partial Public Class frmMain
                                 ' Adds the EDID once per matching file, so a path found in several
                                 ' files lists the EDID several times.
                                 For x = 0 To (BeardFiles.Length - 1)
-                                    BeardFile = BeardFiles(x).ToLower
+                                    BeardFile = BeardFiles(x).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If BeardFile.Contains(Beard) Then cboAFacialHair.Items.Add(HDPT.EDID)
                                 Next x
                             Else
@@ -133,7 +133,7 @@ Partial Public Class frmMain
                                 Dim Beard As String = HDPT.NifPath.ToLower
                                 Dim BeardFile As String
                                 For x = 0 To (BeardFiles.Length - 1)
-                                    BeardFile = BeardFiles(x).ToLower
+                                    BeardFile = BeardFiles(x).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
                                     If BeardFile.Contains(Beard) Then cboAFacialHair.Items.Add(HDPT.EDID)
                                 Next x
                             Else

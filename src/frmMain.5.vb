@@ -127,8 +127,8 @@ Retry:
         Dim SourceNif As clsNifFile
         Dim SourcePath As String
 
-        'Convert FilePath to a full mesh path and check if file exists'
-        SourcePath = SkyrimInstalledPath & "Data\meshes\" & FilePath
+        'Convert FilePath to a full (lowercase) mesh path and check if file exists'
+        SourcePath = SkyrimInstalledPath & "Data\meshes\" & FilePath.ToLower
         If Not File.Exists(SourcePath) Then
             Return Nothing
         End If

@@ -621,9 +621,9 @@ Partial Public Class frmMain
             If IsAppearanceEditableRace(cboARace.SelectedItem) Then
                 MessageBox.Show("Cannot find " + SkyrimInstalledPath + "Data\meshes\actors\character\facegendata\facegeom\skyrim.esm\" + Format(CurrentNPCRecord.ID, "x8") + ".nif" + vbNewLine + vbNewLine + "Using default mesh settings instead.")
             End If
-            ' Falls back to the default mesh, keeping its slot 6 texture. Every race is rebuilt
-            ' here, and the message appears only for editable races.
-            UpdateHeadStructure(GetNPCNif(CurrentNPCRecord.ID).HeadStructure.HeadStructure.ShaderTexture.Textures(6))
+            ' Falls back to the default mesh, keeping its slot 6 texture if the archive has one.
+            ' Every race is rebuilt here, and the message appears only for editable races.
+            UpdateHeadStructure(GetNPCNif(CurrentNPCRecord.ID)?.HeadStructure.HeadStructure.ShaderTexture.Textures(6))
             UpdateHairStructure()
             UpdateFacialHairStructure()
             UpdateEyesColorStructure()

@@ -31,4 +31,39 @@ Public Class JobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ChoosingAnNPCFillsTheTabsAndBuildsOrHidesThePreview()
+        WithForm(
+            Sub(Form)
+                ' No face mesh: the head is built from the record's head parts.
+                Form.cboNPCs.SelectedItem = "Acolyte Jenssen [AcolyteJenssen]"
+                Assert.Equal(1, Form.cboInfoAutoLevel.SelectedIndex)
+                Assert.Equal(1, Form.cboInfoStance.SelectedIndex)
+                Assert.Equal(2, Form.flpSpells.Controls.Count)
+                Assert.Equal(2, Form.flpAIPacks.Controls.Count)
+                Assert.Equal("Male", Form.cboAGender.SelectedItem)
+                Dim Built = Form.gdcPreviewPanel.CurrentModel.ModelStructure
+                Assert.Equal("BeardMaleHumanShort01", Form.cboAFacialHair.SelectedItem)
+                Assert.NotEmpty(Built.FacialHairPartsStructure)
+                Assert.NotEmpty(Built.MarksPartsStructure)
+                Assert.False(Form.picNoPreview.Visible)
+
+                ' Face mesh in the archive: its shapes go to the part slots by their head part's type.
+                Form.cboNPCs.SelectedItem = "Addvar [Addvar]"
+                Dim Face = Form.gdcPreviewPanel.CurrentModel.ModelStructure
+                Assert.Equal("MaleHeadNord", Face.HeadStructure.Name)
+                Assert.Equal("MaleMouthHumanoidDefault", Face.MouthStructure.Name)
+                Assert.Equal("BeardMaleHumanShort01", Face.FacialHairPartsStructure.Single().Name)
+                Assert.Equal("HairMaleNord10", Face.HairPartsStructure.Single().Name)
+                Assert.NotEmpty(Face.EyesPartsStructure)
+                Assert.NotEmpty(Face.BrowsPartsStructure)
+                Assert.Contains("NPC Head [Head]", Face.BonesName)
+
+                ' A race that is not editable hides the preview.
+                Form.cboNPCs.SelectedItem = "Alduin [AlduinBase]"
+                Assert.True(Form.picNoPreview.Visible)
+                Assert.False(Form.nudHealth.Enabled)
+            End Sub)
+    End Sub
+
 End Class
