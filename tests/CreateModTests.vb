@@ -203,41 +203,24 @@ Public Class CreateModTests
     End Sub
 
     <Fact>
-    Public Sub CreateModWithoutAnNPCShowsItsBalloonAndSavesNothing()
+    Public Sub CreateModChecksShowTheirBalloonOnTheirTabAndSaveNothing()
         WithForm(
             Sub(Form)
-                Form.cboNPCs.SelectedIndex = -1
                 Dim Balloons As List(Of Control) = WatchBalloons(Form)
-                Form.btnCreateMod.PerformClick()
-                Assert.Contains(Form.cboNPCs, Balloons)
-                Assert.Equal("", Form.sfdSave.FileName)
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub CreateModWithoutHairShowsItsBalloonOnTheHairTab()
-        WithForm(
-            Sub(Form)
-                Form.cboAHair.SelectedIndex = 0
-                Dim Balloons As List(Of Control) = WatchBalloons(Form)
-                Form.btnCreateMod.PerformClick()
-                Assert.Contains(Form.cboAHair, Balloons)
-                Assert.Same(Form.tbpAppearance, Form.tbcNPCDetails.SelectedTab)
-                Assert.Same(Form.tbpHairs, Form.tbcAppearance.SelectedTab)
-                Assert.Equal("", Form.sfdSave.FileName)
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub CreateModWithoutEyeColourShowsItsBalloonOnThePartsTab()
-        WithForm(
-            Sub(Form)
                 Form.cboAEyesColor.SelectedIndex = 0
-                Dim Balloons As List(Of Control) = WatchBalloons(Form)
                 Form.btnCreateMod.PerformClick()
                 Assert.Contains(Form.cboAEyesColor, Balloons)
                 Assert.Same(Form.tbpAppearance, Form.tbcNPCDetails.SelectedTab)
                 Assert.Same(Form.tbpParts, Form.tbcAppearance.SelectedTab)
+
+                Form.cboAHair.SelectedIndex = 0
+                Form.btnCreateMod.PerformClick()
+                Assert.Contains(Form.cboAHair, Balloons)
+                Assert.Same(Form.tbpHairs, Form.tbcAppearance.SelectedTab)
+
+                Form.cboNPCs.SelectedIndex = -1
+                Form.btnCreateMod.PerformClick()
+                Assert.Contains(Form.cboNPCs, Balloons)
                 Assert.Equal("", Form.sfdSave.FileName)
             End Sub)
     End Sub
