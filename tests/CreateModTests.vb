@@ -234,7 +234,7 @@ Public Class CreateModTests
     ' As a user's drag does: the value moves, then the slider's Scroll event runs.
     Private Shared Sub Drag(Slider As TrackBar, Value As Integer)
         Slider.Value = Value
-        GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Slider, {EventArgs.Empty})
+        Raise(Slider, "OnScroll", EventArgs.Empty)
     End Sub
 
     ''' <summary>

@@ -1,13 +1,7 @@
-Imports System.Reflection
 Imports Microsoft.Xna.Framework
 
 ''' <summary>Jobs 4 to 6: the NPC's lists, its appearance and the head preview.</summary>
 Public Class EditTests
-
-    ' Raises a control's protected On* event (trackbar scrolls, mouse), where a property set raises none.
-    Private Shared Sub Raise(Target As Control, Name As String, Args As EventArgs)
-        Target.GetType.GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, {Args})
-    End Sub
 
     ' Mono's ToolTip.Show keeps a balloon's text as its target's tool tip while the pointer is over the target.
     Private Shared Sub PointAt(Target As Control)

@@ -58,6 +58,11 @@ Public Module FormHarness
         If Failure IsNot Nothing Then Throw New Exception("Form test failed: " & Failure.Message, Failure)
     End Sub
 
+    ' Raises a control's protected On* event (trackbar scrolls, mouse), where a property set raises none.
+    Public Sub Raise(Target As Control, Name As String, Args As EventArgs)
+        Target.GetType.GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {Args})
+    End Sub
+
     Public Sub WaitForLoad(Form As frmMain)
         WaitFor(Function() Form.cboNPCs.SelectedIndex >= 0 AndAlso Not Form.flpLoading.Visible)
     End Sub
