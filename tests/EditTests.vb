@@ -162,6 +162,18 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub CustomFacialHairListsTheLooseBeardAndLoadsIt()
+        WithForm(
+            Sub(Form)
+                Form.cboNPCs.SelectedItem = "Addvar [Addvar]"
+                Form.tbcNPCDetails.SelectedTab = Form.tbpAppearance
+                Form.chkAFacialHairE.Checked = True
+                Assert.Equal("BeardMaleHumanShort01", Form.cboAFacialHair.SelectedItem)
+                Assert.True(Form.gdcPreviewPanel.CurrentModel.ModelStructure.FacialHairPartsStructure.Single.External)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PreviewDrawsOnItsTimerAndTheFirstEntryShowsTheHelpOnce()
         ' The pointer is parked off the preview first, so that only this test's moves enter it.
         Dim Away As New Drawing.Point(Screen.PrimaryScreen.Bounds.Right - 1, 0)

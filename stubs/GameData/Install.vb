@@ -1,6 +1,6 @@
 ' Stands in for the game's install: it writes a small one into a folder (Data\Skyrim.esm,
 ' Data\Strings\Skyrim_English.STRINGS, Data\Skyrim - Meshes.bsa, Data\Skyrim - Textures.bsa and
-' loose custom hair meshes) and registers it as the editor's LoadPaths looks for it.
+' loose custom hair and beard meshes) and registers it as the editor's LoadPaths looks for it.
 '
 ' Public API:
 '   Install.Create(Folder, Optional Register = True) As String
@@ -18,7 +18,7 @@
 '   eyes, brows, a mark; a beard for the male. Each has its mesh, race/base/chargen .tri and
 '   texture set. Complexions, hair colours (and a feather colour), factions, classes, voices,
 '   combat styles, outfits, packages, spells, a shout, items in WEAP and MISC, a KYWD group that
-'   the editor skips, and loose custom hairs under Data\meshes\actors\character\character assets\hair.
+'   the editor skips, and loose custom hairs and a beard under Data\meshes\actors\character\character assets.
 Imports Microsoft.Win32
 
 Public Class Install
@@ -58,13 +58,14 @@ Public Class Install
         IO.File.WriteAllBytes(IO.Path.Combine(Data, "Skyrim - Meshes.bsa"), BsaFile.MeshesArchive(Meshes(Parts)))
         IO.File.WriteAllBytes(IO.Path.Combine(Data, "Skyrim - Textures.bsa"), BsaFile.TexturesArchive(Textures(Parts)))
 
-        ' Custom hairs: the same head parts as loose files, in a larger shape.
-        Dim HairFolder As String = IO.Path.Combine(Data, "meshes", "actors", "character", "character assets", "hair")
-        IO.Directory.CreateDirectory(HairFolder)
-        For Each P In Parts.Where(Function(x) x.EDID = "HairFemaleNord04" Or x.EDID = "HairMaleNord10")
+        ' Custom hairs and beard: the same head parts as loose files at their MODL paths under
+        ' Data\meshes (lowercase), in a larger shape.
+        For Each P In Parts.Where(Function(x) x.EDID = "HairFemaleNord04" Or x.EDID = "HairMaleNord10" Or x.EDID = "BeardMaleHumanShort01")
             Dim Custom As New Part With {.EDID = P.EDID, .Type = P.Type, .Model = P.Model, .TexDir = P.TexDir, .Shader = P.Shader, .Alpha = P.Alpha,
-                                         .Geometry = Ellipsoid(0, -1, 5, 12, 13, 11)}
-            IO.File.WriteAllBytes(IO.Path.Combine(HairFolder, IO.Path.GetFileName(P.Model).ToLower & ".nif"), NifWriter.HeadPartMesh(Shape(Custom, Nothing)))
+                                         .Geometry = If(P.Type = 3, Ellipsoid(0, -1, 5, 12, 13, 11), Ellipsoid(0, 6, -8, 8, 5, 6))}
+            Dim Loose As String = IO.Path.Combine({Data, "meshes"}.Concat(P.Model.ToLower.Split("\"c)).ToArray) & ".nif"
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Loose))
+            IO.File.WriteAllBytes(Loose, NifWriter.HeadPartMesh(Shape(Custom, Nothing)))
         Next
 
         If Register Then
@@ -114,7 +115,7 @@ Public Class Install
     ' A part's texture set: its own record (form ID + &H100) with paths as the master file gives
     ' them (under textures\); the head has a skin and a specular map too.
     Private Shared Function TexturePaths(P As Part) As String()
-        Dim Name As String = "actors\character\" & P.TexDir & "\" & IO.Path.GetFileName(P.Model).ToLower
+        Dim Name As String = "actors\character\" & P.TexDir & "\" & P.Model.Substring(P.Model.LastIndexOf("\"c) + 1).ToLower
         If P.Type = 1 Then Return {Name & ".dds", Name & "_msn.dds", Name & "_sk.dds", "", "", "", "", Name & "_s.dds", ""}
         Return {Name & ".dds", Name & "_msn.dds", "", "", "", "", "", "", ""}
     End Function
