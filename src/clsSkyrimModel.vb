@@ -138,11 +138,11 @@ Public Class clsSkyrimModel
         End If
     End Sub
     ''' <summary>
-    ''' Requires both MouthMesh and HeadMesh to be present, because they are called without a
-    ''' null check.
+    ''' Requires HeadMesh to be present, because it is called without a null check; a head
+    ''' without a mouth part has no MouthMesh.
     ''' </summary>
     Public Sub UpdateVertices()
-        MouthMesh.UpdateVertices()
+        If MouthMesh IsNot Nothing Then MouthMesh.UpdateVertices()
         HeadMesh.UpdateVertices()
         For n As Int32 = 0 To MarksPartMeshes.Count - 1
             MarksPartMeshes(n).UpdateVertices()
@@ -205,7 +205,8 @@ Partial Public Class clsMesh
         MeshStructure.ApplyMorphs()
         LoadDrawVertex()
         ' A new buffer is allocated on every call, sized to the current vertex count, so a
-        ' change in vertex count is handled.
+        ' change in vertex count is handled; the previous one is released first.
+        If VertexBuffer IsNot Nothing Then VertexBuffer.Dispose()
         VertexBuffer = New VertexBuffer(GraphicsControl.GraphicsDevice, SkyrimVertexStructure.VertexDeclaration, DrawVertex.Length, BufferUsage.None)
         VertexBuffer.SetData(Of SkyrimVertexStructure)(DrawVertex)
     End Sub

@@ -9,7 +9,9 @@ Public Class clsTES5ModFile
     ''' </summary>
     ''' <remarks></remarks>
     Function ReadSByte() As SByte
-        Return Convert.ToSByte(TES5ModStream.ReadByte)
+        ' Bytes 128 to 255 stand for -128 to -1.
+        Dim Value As Integer = TES5ModStream.ReadByte
+        Return Convert.ToSByte(If(Value > 127, Value - 256, Value))
     End Function
     ''' <summary>
     ''' Reads 1 unsigned byte and advances reader
@@ -248,7 +250,7 @@ Public Class clsTES5ModFile
                 Value.Data = BitConverter.ToInt16(Buffer, 0)
 
                 'UInt32
-            Case "FULL", "SHRT", "RNAM", "SPLO", "SCRI", "COCT", "PKID", "CNAM", "PNAM", "VTCK", "HCLF", "ZNAM", "DOFT", "SOFT", "CRIF", "FTST"
+            Case "FULL", "SHRT", "RNAM", "SPCT", "SPLO", "SCRI", "COCT", "PKID", "CNAM", "PNAM", "VTCK", "HCLF", "ZNAM", "DOFT", "SOFT", "CRIF", "FTST"
                 ReDim Buffer(0 To 3)
                 SourceStream.Read(Buffer, 0, 4)
                 Value.Data = BitConverter.ToUInt32(Buffer, 0)
@@ -324,7 +326,7 @@ Public Class clsTES5ModFile
                 Value.Data = BitConverter.ToInt16(Buffer, 0)
 
                 'UInt32
-            Case "RNAM", "SPLO", "SCRI", "COCT", "PKID", "CNAM", "PNAM", "VTCK", "HCLF", "ZNAM", "DOFT", "SOFT", "CRIF", "FTST"
+            Case "RNAM", "SPCT", "SPLO", "SCRI", "COCT", "PKID", "CNAM", "PNAM", "VTCK", "HCLF", "ZNAM", "DOFT", "SOFT", "CRIF", "FTST"
                 ReDim Buffer(0 To 3)
                 SourceStream.Read(Buffer, 0, 4)
                 Value.Data = BitConverter.ToUInt32(Buffer, 0)
@@ -589,7 +591,7 @@ Public Class clsTES5ModFile
     ''' </summary>
     ''' <remarks></remarks>
     Sub WriteSByte(Target As SByte)
-        Dim Value() As Byte = BitConverter.GetBytes(CShort(Target))
+        Dim Value() As Byte = {CByte(Target And &HFF)}
         TES5ModStream.Write(Value, 0, Value.Count)
     End Sub
     ''' <summary>
@@ -604,7 +606,7 @@ Public Class clsTES5ModFile
     ''' </summary>
     ''' <remarks></remarks>
     Sub WriteChar(Target As Char)
-        Dim Value() As Byte = BitConverter.GetBytes(Target)
+        Dim Value() As Byte = {Convert.ToByte(Target)}
         TES5ModStream.Write(Value, 0, Value.Count)
     End Sub
     ''' <summary>

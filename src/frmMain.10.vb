@@ -158,6 +158,7 @@ Partial Public Class frmMain
             ' combo box is hidden. This is the reverse of the default layout set when the
             ' appearance inputs are cleared.
             chkAHairColorE.Checked = True
+            chkAHairColorE.Text = "Hair Color: (Custom)"
             tkbARed.Visible = True
             tkbAGreen.Visible = True
             tkbABlue.Visible = True

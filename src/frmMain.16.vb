@@ -87,12 +87,13 @@ Partial Public Class frmMain
                     Me.tkbAOverbiteUnderbite.Value = CInt(BitConverter.ToSingle(CurrentNPCRecord.Fields(i).Data, 64) * 100)
                     Me.tkbAEyesForwardBack.Value = CInt(-BitConverter.ToSingle(CurrentNPCRecord.Fields(i).Data, 68) * 100)
                 Case "NAMA"
-                    ' NAMA is read as Int32 values at offsets 0, 8 and 12. Offset 4 is not read,
+                    ' NAMA holds Int32 values at offsets 0, 8 and 12. Offset 4 is not read,
                     ' so Data must hold at least 16 bytes.
-                    NoseIndex = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 0)
-                    EyesIndex = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 8)
-                    LipsIndex = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 12)
-                    ' An index at or past the end of the list leaves that combo's current
+                    NoseIndex = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 0)
+                    EyesIndex = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 8)
+                    LipsIndex = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 12)
+                    ' An index at or past the end of the list (a negative one, such as -1 for
+                    ' none, reads as a large unsigned value) leaves that combo's current
                     ' selection unchanged instead of throwing.
                     If NoseIndex < Me.cboANose.Items.Count Then Me.cboANose.SelectedIndex = NoseIndex
                     If EyesIndex < Me.cboAEyes.Items.Count Then Me.cboAEyes.SelectedIndex = EyesIndex

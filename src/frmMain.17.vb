@@ -233,11 +233,12 @@ Partial Public Class frmMain
                 Case "NAMA"
                     ' NAMA holds Int32 indexes at offsets 0, 8 and 12; the value at offset 4 is
                     ' not used here.
-                    Dim NoseIndex As UInt32 = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 0)
-                    Dim EyesIndex As UInt32 = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 8)
-                    Dim LipsIndex As UInt32 = BitConverter.ToInt32(CurrentNPCRecord.Fields(i).Data, 12)
+                    Dim NoseIndex As UInt32 = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 0)
+                    Dim EyesIndex As UInt32 = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 8)
+                    Dim LipsIndex As UInt32 = BitConverter.ToUInt32(CurrentNPCRecord.Fields(i).Data, 12)
 
-                    ' An index at or past the item count is skipped, so that combo keeps its
+                    ' An index at or past the item count (a negative one, such as -1 for none,
+                    ' reads as a large unsigned value) is skipped, so that combo keeps its
                     ' current selection instead of throwing.
                     If NoseIndex < cboANose.Items.Count Then cboANose.SelectedIndex = NoseIndex
                     If EyesIndex < cboAEyes.Items.Count Then cboAEyes.SelectedIndex = EyesIndex

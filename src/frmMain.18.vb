@@ -232,7 +232,8 @@ Partial Public Class frmMain
     If IsAppearanceEditableRace(cboARace.SelectedItem) Then
       SetDefaultAppearanceInputUIs()
       cboAHead.SelectedIndex = 0
-      UpdateHeadStructure(gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.ShaderTexture.Textures(6))
+      ' With no model loaded, the head structure is rebuilt without a source texture.
+      UpdateHeadStructure(If(gdcPreviewPanel.CurrentModel Is Nothing, Nothing, gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.ShaderTexture.Textures(6)))
       UpdateHairStructure()
       UpdateEyesColorStructure()
       UpdateHairColorStructure()
@@ -260,7 +261,8 @@ Partial Public Class frmMain
     If IsAppearanceEditableRace(cboARace.SelectedItem) Then
       SetDefaultAppearanceInputUIs()
       cboAHead.SelectedIndex = 0
-      UpdateHeadStructure(gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.ShaderTexture.Textures(6))
+      ' With no model loaded, the head structure is rebuilt without a source texture.
+      UpdateHeadStructure(If(gdcPreviewPanel.CurrentModel Is Nothing, Nothing, gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.ShaderTexture.Textures(6)))
       UpdateHairStructure()
       UpdateEyesColorStructure()
       UpdateHairColorStructure()

@@ -52,8 +52,7 @@ Partial Public Class frmMain
                     Try
                         ModFile.TES5ModStream = IO.File.Open(ofdLoad.FileName, IO.FileMode.Open, IO.FileAccess.Read)
                     Catch ex As IO.IOException
-                        ' Retry loops back to open the file again. Cancel runs End, which quits
-                        ' the whole application rather than just this load.
+                        ' Retry loops back to open the file again. Cancel abandons this load.
                         If MessageBox.Show(ofdLoad.FileName & _
                              vbCrLf & vbCrLf & _
                              "Another program has not release this file from use or has not close it after use. You can try again or close the program that is accessing this file.", _
@@ -61,7 +60,7 @@ Partial Public Class frmMain
                              MessageBoxButtons.RetryCancel, _
                              MessageBoxIcon.Error, _
                              MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Retry Then Continue Do
-                        End
+                        Exit Sub
                     End Try
                     Exit Do
                 Loop

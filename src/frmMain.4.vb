@@ -18,9 +18,9 @@ Partial Public Class frmMain
                         SkyrimInstalledPath = ofdLoad.FileName.Remove(ofdLoad.FileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
                         SkyrimInstalledPath = SkyrimInstalledPath.Remove(SkyrimInstalledPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
 
-                        ' Data\Strings\ must exist under the derived root, or Directory.GetFiles
-                        ' throws.
-                        Dim StringsFiles() As String = IO.Directory.GetFiles(SkyrimInstalledPath & "Data\Strings\")
+                        ' A missing Data\Strings\ under the derived root gives no files, so the
+                        ' strings dialog follows.
+                        Dim StringsFiles() As String = If(IO.Directory.Exists(SkyrimInstalledPath & "Data\Strings\"), IO.Directory.GetFiles(SkyrimInstalledPath & "Data\Strings\"), New String() {})
                         Dim TempString As String
 
                         ' The name is lowercased before the match, so case is ignored. When

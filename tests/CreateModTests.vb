@@ -90,12 +90,19 @@ Public Class CreateModTests
     End Sub
 
     <Fact>
-    Public Sub LoadingAFileThatIsNotAPluginGivesItsMessageAndKeepsTheList()
+    Public Sub LoadingABrokenOrHeldFileGivesItsMessageAndKeepsTheList()
         Dim FileName As String = Path.Combine(NewFolder(), "Broken.esp")
         File.WriteAllText(FileName, "not a plugin")
         WithForm(
             Sub(Form)
                 Dim MasterNPCs As Integer = Form.cboNPCs.Items.Count
+                ' Held by another program: Cancel at the retry prompt abandons the load.
+                Using Held As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.None)
+                    AnswerNextFileDialog(FileName)
+                    Dim InUse As Func(Of String) = AnswerNextMessageBox()
+                    Form.btnSwitchNPCSource.PerformClick()
+                    Assert.StartsWith(FileName, InUse())
+                End Using
                 AnswerNextFileDialog(FileName)
                 Dim Message As Func(Of String) = AnswerNextMessageBox()
                 Form.btnSwitchNPCSource.PerformClick()
@@ -162,7 +169,7 @@ Public Class CreateModTests
                 Assert.Equal({&H602UI, &H603UI, &H601UI}, Fields(Record, "SNAM").Select(Function(F) CType(F, clsTES5Mod.clsSNAM).ID))
                 Assert.Equal(2, CType(Fields(Record, "SNAM").Last, clsTES5Mod.clsSNAM).Rank)
                 Assert.Equal(Types.IndexOf("SNAM") + 1, Types.LastIndexOf("SNAM") - 1)
-                Assert.Equal(2UI, BitConverter.ToUInt32(Field(Record, "SPCT"), 0))
+                Assert.Equal(2UI, Field(Record, "SPCT"))
                 Assert.Equal({&HC02UI, &HC01UI}, Fields(Record, "SPLO"))
                 Assert.Equal(Types.IndexOf("SPCT") + 1, Types.IndexOf("SPLO"))
                 Assert.Equal(3UI, Field(Record, "COCT"))

@@ -107,7 +107,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub HairColourReachesTheShadersAndGenderRebuildsTheHead()
+    Public Sub HairColourReachesTheShadersAndGenderAndHeadPresetRebuildTheHead()
         WithForm(
             Sub(Form)
                 Form.tbcNPCDetails.SelectedTab = Form.tbpAppearance
@@ -121,6 +121,9 @@ Public Class EditTests
                 Assert.Equal("MaleHeadNord", Form.gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.Name)
                 Assert.Equal("HairMaleNord10", Form.gdcPreviewPanel.CurrentModel.ModelStructure.HairPartsStructure(0).Name)
                 Assert.Contains("BeardMaleHumanShort01", Form.cboAFacialHair.Items.Cast(Of String))
+                ' A head preset takes that NPC's appearance, whose lips index is -1 (none).
+                Form.cboAHead.SelectedItem = "Addvar [Addvar]"
+                Assert.Equal("BeardMaleHumanShort01", Form.gdcPreviewPanel.CurrentModel.ModelStructure.FacialHairPartsStructure.Single.Name)
             End Sub)
     End Sub
 
@@ -181,6 +184,14 @@ Public Class EditTests
         WithForm(
             Sub(Form)
                 Dim Device = Form.gdcPreviewPanel.GraphicsDevice
+                Device.DrawnVertices = Nothing
+                WaitFor(Function() Device.DrawnVertices Is Form.gdcPreviewPanel.CurrentModel.HairPartMeshes.Last.DrawVertex, 10)
+                ' A head without a mouth part is rebuilt on a slider change and drawn too.
+                With Form.gdcPreviewPanel
+                    .CurrentModel.ModelStructure.MouthStructure = Nothing
+                    .CurrentModel = New clsSkyrimModel(.CurrentModel.ModelStructure, Form.gdcPreviewPanel)
+                End With
+                Raise(Form.tkbANoseLongShort, "OnScroll", EventArgs.Empty)
                 Device.DrawnVertices = Nothing
                 WaitFor(Function() Device.DrawnVertices Is Form.gdcPreviewPanel.CurrentModel.HairPartMeshes.Last.DrawVertex, 10)
 

@@ -177,7 +177,7 @@ Public Class EsmTests
         Dim ModFile As clsTES5ModFile = Open(EsmFile.PluginFile(EsmFile.Group("FACT", EsmFile.Record("FACT", 9, EsmFile.TextField("EDID", "F"))),
             EsmFile.Group("NPC_", EsmFile.Record("NPC_", &H1A2B, EsmFile.TextField("EDID", "TestNPC"), EsmFile.TextField("FULL", "Lydia"),
                 EsmFile.Field("NAM5", {255, 0}), EsmFile.Field("SNAM", {1, 0, 0, 0, 2, 0, 0, 0}), EsmFile.Field("CNTO", {5, 0, 0, 0, 3, 0, 0, 0}),
-                EsmFile.UIntField("RNAM", &H13746), EsmFile.FloatField("NAM6", 0.5F), EsmFile.UIntField("NAM8", 1), EsmFile.Field("DNAM", {9, 8, 7})))))
+                EsmFile.UIntField("SPCT", 1), EsmFile.UIntField("RNAM", &H13746), EsmFile.FloatField("NAM6", 0.5F), EsmFile.UIntField("NAM8", 1), EsmFile.Field("DNAM", {9, 8, 7})))))
         Dim ExternalNPCs As New List(Of clsRecord)
         ModFile.GetTES4Record()
         Do Until ModFile.TES5ModStream.Position >= ModFile.TES5ModStream.Length
@@ -195,6 +195,10 @@ Public Class EsmTests
         ModFile.TES5ModStream.Close()
         Dim Source As clsRecord = ExternalNPCs.Single
         Assert.Equal("Lydia", Source.Fields(1).Data)
+        ' GetEditedNPCRecord's clone: its faction and item entries are its own.
+        Dim Clone As clsRecord = Source.Clone
+        Clone.Fields(3).Data.Rank = 9
+        Clone.Fields(4).Data.Count = 9
 
         ' btnCreateMod_Click
         Dim OutPath As String = Path.GetTempFileName()
@@ -228,5 +232,22 @@ Public Class EsmTests
         Next
         Assert.Equal(CByte(2), Copy.Fields(3).Data.Rank)
         Assert.Equal(3, Copy.Fields(4).Data.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SByteAndCharTakeOneByteWrittenAndRead()
+        Dim FilePath As String = Path.GetTempFileName()
+        Dim Writer As New clsTES5ModFile
+        Writer.TES5ModStream = File.Open(FilePath, FileMode.Create)
+        Writer.WriteSByte(-56)
+        Writer.WriteChar("A"c)
+        Writer.WriteSByte(7)
+        Writer.TES5ModStream.Close()
+        Assert.Equal(New Byte() {200, 65, 7}, File.ReadAllBytes(FilePath))
+        Dim Reader As clsTES5ModFile = Open(File.ReadAllBytes(FilePath))
+        Assert.Equal(CSByte(-56), Reader.ReadSByte())
+        Assert.Equal("A"c, Reader.ReadChar())
+        Assert.Equal(CSByte(7), Reader.ReadSByte())
+        Reader.TES5ModStream.Close()
     End Sub
 End Class

@@ -15,6 +15,8 @@ Public Class JobTests
     <Fact>
     Public Sub LocatingTheMasterFileByHandLoadsTheRest()
         Dim InstallPath As String = GetInstallPath()
+        Dim NoStrings As String = GameData.Install.Create(Path.Combine(Path.GetTempPath(), "npc-editor-tests", "nostrings"), Register:=False)
+        Directory.Delete(Path.Combine(NoStrings, "Data", "Strings"), True)
         GameData.Install.Unregister()
         Try
             WithForm(
@@ -22,6 +24,18 @@ Public Class JobTests
                     WaitFor(Function() Form.tlpFileLoad.Visible)
                     Assert.Equal("Please select Skyrim.esm file:", Form.ofdLoad.Title)
                     AnswerNextFileDialog(Path.Combine(InstallPath, "Data", "Skyrim.esm"))
+                    Form.btnSelectFile.PerformClick()
+                    WaitForLoad(Form)
+                    Assert.StartsWith("Abelone", Form.cboNPCs.SelectedItem.ToString())
+                End Sub, Loaded:=False)
+            ' An install without Data\Strings: the strings file is asked for next, then loading goes on.
+            WithForm(
+                Sub(Form)
+                    WaitFor(Function() Form.tlpFileLoad.Visible)
+                    AnswerNextFileDialog(Path.Combine(NoStrings, "Data", "Skyrim.esm"))
+                    Form.btnSelectFile.PerformClick()
+                    Assert.Equal("Please select Skyrim's strings file:", Form.ofdLoad.Title)
+                    AnswerNextFileDialog(Path.Combine(InstallPath, "Data", "Strings", "Skyrim_English.STRINGS"))
                     Form.btnSelectFile.PerformClick()
                     WaitForLoad(Form)
                     Assert.StartsWith("Abelone", Form.cboNPCs.SelectedItem.ToString())
@@ -58,6 +72,9 @@ Public Class JobTests
                 Assert.NotEmpty(Face.EyesPartsStructure)
                 Assert.NotEmpty(Face.BrowsPartsStructure)
                 Assert.Contains("NPC Head [Head]", Face.BonesName)
+                ' Its lips index is -1 (none): the lips keep their default, the nose index applies.
+                Assert.Equal(0, Form.cboALips.SelectedIndex)
+                Assert.Equal(1, Form.cboANose.SelectedIndex)
 
                 ' A race that is not editable hides the preview.
                 Form.cboNPCs.SelectedItem = "Alduin [AlduinBase]"

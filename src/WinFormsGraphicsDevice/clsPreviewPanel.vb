@@ -43,21 +43,24 @@ Namespace WinFormsGraphicsDevice
         ''' and hair, so every overlay part is drawn after the head it sits on.
         ''' </summary>
         Protected Overrides Sub Draw()
-            ' Only the colour target is cleared, so the depth value 1 and stencil value 0 passed
-            ' here have no effect.
-            GraphicsDevice.Clear(ClearOptions.Target, BackgroundColor, 1, 0)
+            ' The colour target and the depth buffer (to 1) are cleared, so the last frame's
+            ' depth values hide nothing of this one; the stencil value 0 has no effect.
+            GraphicsDevice.Clear(ClearOptions.Target Or ClearOptions.DepthBuffer, BackgroundColor, 1, 0)
             ' With no model assigned, the panel shows only the background colour.
             If CurrentModel IsNot Nothing Then
-                GraphicsDevice.SetVertexBuffer(CurrentModel.MouthMesh.VertexBuffer)
-                ' The effect parameters are rebuilt for each mesh just before its passes are
-                ' applied, so one mesh's textures and flags do not carry over to the next.
-                CurrentModel.MouthMesh.LoadEffect()
-                For p As Int32 = 0 To CurrentModel.MouthMesh.Effect.CurrentTechnique.Passes.Count - 1
-                    CurrentModel.MouthMesh.Effect.CurrentTechnique.Passes(p).Apply()
-                    ' Every three vertices in DrawVertex form one triangle, so a mesh with 300
-                    ' vertices draws 100 triangles.
-                    GraphicsDevice.DrawUserPrimitives(Of SkyrimVertexStructure)(PrimitiveType.TriangleList, CurrentModel.MouthMesh.DrawVertex, 0, CurrentModel.MouthMesh.DrawVertex.Length / 3, SkyrimVertexStructure.VertexDeclaration)
-                Next
+                ' A head without a mouth part has no mouth mesh to draw.
+                If CurrentModel.MouthMesh IsNot Nothing Then
+                    GraphicsDevice.SetVertexBuffer(CurrentModel.MouthMesh.VertexBuffer)
+                    ' The effect parameters are rebuilt for each mesh just before its passes are
+                    ' applied, so one mesh's textures and flags do not carry over to the next.
+                    CurrentModel.MouthMesh.LoadEffect()
+                    For p As Int32 = 0 To CurrentModel.MouthMesh.Effect.CurrentTechnique.Passes.Count - 1
+                        CurrentModel.MouthMesh.Effect.CurrentTechnique.Passes(p).Apply()
+                        ' Every three vertices in DrawVertex form one triangle, so a mesh with 300
+                        ' vertices draws 100 triangles.
+                        GraphicsDevice.DrawUserPrimitives(Of SkyrimVertexStructure)(PrimitiveType.TriangleList, CurrentModel.MouthMesh.DrawVertex, 0, CurrentModel.MouthMesh.DrawVertex.Length / 3, SkyrimVertexStructure.VertexDeclaration)
+                    Next
+                End If
 
                 GraphicsDevice.SetVertexBuffer(CurrentModel.HeadMesh.VertexBuffer)
                 CurrentModel.HeadMesh.LoadEffect()

@@ -9,13 +9,15 @@ Namespace clsTES5Mod
             NewField.FieldType = FieldType
             NewField.Size = Size
 
-            ' Only a Byte() payload is copied. Any other Data, including clsHEDR, clsSNAM and
-            ' clsCNTO objects, is assigned as is, so a reference-type value is shared by the
-            ' original and the clone.
+            ' A Byte() payload and clsHEDR, clsSNAM and clsCNTO objects are copied, so the clone
+            ' shares none of them with the original. Any other Data (strings and numbers) is
+            ' assigned as is.
             Select Case TypeName(Data)
                 Case "Byte()"
                     NewField.Data = New Byte(Data.Length - 1) {}
                     Array.Copy(Data, NewField.Data, Data.Length)
+                Case "clsHEDR", "clsSNAM", "clsCNTO"
+                    NewField.Data = Data.Clone
                 Case Else
                     NewField.Data = Data
             End Select

@@ -354,7 +354,8 @@ Public Class Install
 
     ' An NPC_ record's fields: EDID, FULL (string ID), ACBS (byte 0 flags: 1 female, 2 essential,
     ' 16 auto-level; byte 2: 8 stance), RNAM, DNAM (skills, health/magicka/stamina at 36/38/40),
-    ' AIDT, the given fields, NAM6 scale, NAM7 weight, NAM9 sliders, NAMA (nose, -, eyes, lips).
+    ' AIDT, the given fields, NAM6 scale, NAM7 weight, NAM9 sliders, NAMA (nose, -, eyes, lips;
+    ' Addvar's lips are -1, no preset).
     Private Shared Function Npc(EDID As String, NameID As UInt32, Flags As Byte, Flags2 As Byte, Race As UInt32, Health As UShort, Magicka As UShort, Stamina As UShort,
                                 AIDT() As Byte, Weight As Single, Sliders() As Single, ParamArray Fields As Byte()()) As Byte()
         Dim ACBS(23) As Byte
@@ -370,7 +371,7 @@ Public Class Install
         For i = 0 To 17
             BitConverter.GetBytes(Sliders(i)).CopyTo(NAM9, i * 4)
         Next
-        Dim NAMA As Byte() = EsmFile.Join(BitConverter.GetBytes(1), BitConverter.GetBytes(-1), BitConverter.GetBytes(1), BitConverter.GetBytes(1))
+        Dim NAMA As Byte() = EsmFile.Join(BitConverter.GetBytes(1), BitConverter.GetBytes(-1), BitConverter.GetBytes(1), BitConverter.GetBytes(If(EDID = "Addvar", -1, 1)))
         Return EsmFile.Join(EsmFile.TextField("EDID", EDID), EsmFile.UIntField("FULL", NameID), EsmFile.Field("ACBS", ACBS), EsmFile.UIntField("RNAM", Race),
                             EsmFile.Field("DNAM", DNAM), EsmFile.Field("AIDT", AI), EsmFile.Join(Fields),
                             EsmFile.FloatField("NAM6", 1), EsmFile.FloatField("NAM7", Weight), EsmFile.Field("NAM9", NAM9), EsmFile.Field("NAMA", NAMA))

@@ -11,6 +11,7 @@ Namespace Microsoft.Xna.Framework.Graphics
 
     Public Enum ClearOptions
         Target = 1
+        DepthBuffer = 2
     End Enum
 
     Public Enum PrimitiveType
@@ -97,7 +98,11 @@ Namespace Microsoft.Xna.Framework.Graphics
     End Class
 
     Public MustInherit Class GraphicsResource
+        Implements IDisposable
         Public Property GraphicsDevice As GraphicsDevice
+        ' Stand-in only: nothing is held on a device, so there is nothing to release.
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public MustInherit Class Texture
