@@ -119,7 +119,7 @@ Public Class clsTES5ModFile
     ''' </summary>
     ''' <remarks>Returns empty string if Length is 0</remarks>
     Function ReadShortString() As String
-        Dim Length As Int32 = Convert.ToInt32(TES5ModStream.ReadByte)
+        Dim Length As Int32 = TES5ModStream.ReadByte
         Dim Value As String = ""
         For I = 0 To Length - 1
             Value &= Convert.ToChar(TES5ModStream.ReadByte())
@@ -675,7 +675,7 @@ Public Class clsTES5ModFile
     ''' <remarks>Writes empty string if String is Nothing or Zero Length</remarks>
     Sub WriteString(Target As String)
         ' Any character above code 255 makes Convert.ToByte below throw an OverflowException.
-        Dim Length() As Byte = BitConverter.GetBytes(Convert.ToInt32(Target.Length))
+        Dim Length() As Byte = BitConverter.GetBytes(Target.Length)
         TES5ModStream.Write(Length, 0, Length.Count)
         For I = 0 To Target.Length - 1
             TES5ModStream.WriteByte(Convert.ToByte(Target(I)))
@@ -697,7 +697,6 @@ Public Class clsTES5ModFile
     ''' </summary>
     ''' <remarks>Always writes at least 0x00, no empty strings in zString (at least Skyrim)</remarks>
     Sub WriteZString(Target As String)
-        Dim Length() As Byte = BitConverter.GetBytes(Convert.ToInt32(Target.Length))
         For I = 0 To Target.Length - 1
             TES5ModStream.WriteByte(Convert.ToByte(Target(I)))
         Next
