@@ -804,7 +804,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         'Size
         TES5ModStream.Seek(4, System.IO.SeekOrigin.Current)
@@ -838,11 +838,11 @@ Public Class clsTES5ModFile
         End If
 
         Offset = 0
-        DeFlated = New System.IO.MemoryStream(TotalBytes)
+        DataStream = New System.IO.MemoryStream(TotalBytes)
         ' Offset counts declared field sizes against the uncompressed length. It stays in step
         ' with the stream only while each field reader consumes exactly the Size it declares.
         Do While Offset < TotalSize
-            NewField = Me.ReadGenericField(DeFlated)
+            NewField = Me.ReadGenericField(DataStream)
 
             ' The whole record body is already read from the file, so leaving at the first EDID
             ' still leaves the file stream at the next record.
@@ -865,7 +865,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             .Type = Me.ReadType
@@ -899,9 +899,9 @@ Public Class clsTES5ModFile
         End If
 
         Offset = 0
-        DeFlated = New System.IO.MemoryStream(TotalBytes)
+        DataStream = New System.IO.MemoryStream(TotalBytes)
         Do While Offset < TotalSize
-            NewRecord.Fields.Add(Me.ReadGenericField(DeFlated))
+            NewRecord.Fields.Add(Me.ReadGenericField(DataStream))
 
             Offset += NewRecord.Fields.Last.GetSize
         Loop
@@ -919,7 +919,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             .Type = Me.ReadType
@@ -951,9 +951,9 @@ Public Class clsTES5ModFile
         End If
 
         Offset = 0
-        DeFlated = New System.IO.MemoryStream(TotalBytes)
+        DataStream = New System.IO.MemoryStream(TotalBytes)
         Do While Offset < TotalSize
-            NewRecord.Fields.Add(Me.ReadNPCField(DeFlated))
+            NewRecord.Fields.Add(Me.ReadNPCField(DataStream))
 
             Offset += NewRecord.Fields.Last.GetSize
         Loop
@@ -968,7 +968,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             ' Type, revision, version and the unknown word are read only to advance to the data.
@@ -999,9 +999,9 @@ Public Class clsTES5ModFile
             End If
 
             Offset = 0
-            DeFlated = New System.IO.MemoryStream(TotalBytes)
+            DataStream = New System.IO.MemoryStream(TotalBytes)
             Do While Offset < TotalSize
-                Offset += Me.ReadHDPTField(NewRecord, DeFlated)
+                Offset += Me.ReadHDPTField(NewRecord, DataStream)
             Loop
         End With
 
@@ -1012,7 +1012,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             ' Type, revision, version and the unknown word are read only to advance to the data.
@@ -1043,9 +1043,9 @@ Public Class clsTES5ModFile
             End If
 
             Offset = 0
-            DeFlated = New System.IO.MemoryStream(TotalBytes)
+            DataStream = New System.IO.MemoryStream(TotalBytes)
             Do While Offset < TotalSize
-                Offset += Me.ReadTXSTField(NewRecord, DeFlated)
+                Offset += Me.ReadTXSTField(NewRecord, DataStream)
             Loop
         End With
 
@@ -1056,7 +1056,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             ' Type, revision, version and the unknown word are read only to advance to the data.
@@ -1087,9 +1087,9 @@ Public Class clsTES5ModFile
             End If
 
             Offset = 0
-            DeFlated = New System.IO.MemoryStream(TotalBytes)
+            DataStream = New System.IO.MemoryStream(TotalBytes)
             Do While Offset < TotalSize
-                Offset += Me.ReadCLFMField(NewRecord, DeFlated)
+                Offset += Me.ReadCLFMField(NewRecord, DataStream)
             Loop
         End With
 
@@ -1107,7 +1107,7 @@ Public Class clsTES5ModFile
         Dim Offset As UInt32
         Dim Compressed As Boolean
         Dim TotalBytes() As Byte
-        Dim DeFlated As System.IO.MemoryStream
+        Dim DataStream As System.IO.MemoryStream
 
         With NewRecord
             .Type = Me.ReadType
@@ -1139,9 +1139,9 @@ Public Class clsTES5ModFile
         End If
 
         Offset = 0
-        DeFlated = New System.IO.MemoryStream(TotalBytes)
+        DataStream = New System.IO.MemoryStream(TotalBytes)
         Do While Offset < TotalSize
-            NewRecord.Fields.Add(Me.ReadExternalNPCField(DeFlated))
+            NewRecord.Fields.Add(Me.ReadExternalNPCField(DataStream))
 
             Offset += NewRecord.Fields.Last.GetSize
         Loop
