@@ -177,9 +177,9 @@ Namespace clsTES5Mod
         ''' <summary>
         ''' Returns the first exact match, or Nothing when no file matches.
         ''' </summary>
-        Public Function GetFile(ByVal FilePath As String) As clsBSAFile
+        Public Function GetFile(ByVal FileName As String) As clsBSAFile
             For i = 0 To Files.Count - 1
-                If Files(i).FileName = FilePath Then Return Files(i)
+                If Files(i).FileName = FileName Then Return Files(i)
             Next
             Return Nothing
         End Function
