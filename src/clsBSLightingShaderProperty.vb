@@ -86,7 +86,7 @@ Public Class clsBSLightingShaderProperty
     End Function
 
     ''' <summary>
-    ''' 108 bytes before the shader type's own fields (no extra data).
+    ''' 100 bytes before the shader type's own fields (no extra data).
     ''' </summary>
     Public Function GetSize() As UInt32
 

@@ -60,7 +60,7 @@ Public Class clsNiTriShape
     End Function
 
     ''' <summary>
-    ''' 93 bytes with no extra data and no materials; 8 more a material.
+    ''' 97 bytes with no extra data and no materials; 8 more a material.
     ''' </summary>
     Public Function GetSize() As UInt32
 
