@@ -138,7 +138,7 @@ Public Class clsNif
                 Case 3
                     Part.DrawRank = frmMain.GetHairDrawRank(HDPT.NifPath)
                     HeadStructure.HairPartsStructure.Add(Part)
-                Case 4
+                Case clsTES5Mod.HDPTTypes.FacialHair
                     Part.DrawRank = frmMain.GetFacialHairDrawRank(HDPT.NifPath)
                     HeadStructure.FacialHairPartsStructure.Add(Part)
                 Case 5
