@@ -61,39 +61,39 @@ Public Class clsTri
     ''' These helpers decode with BitConverter, which uses the host byte order.
     ''' </summary>
     Private Function ReadShort() As Short
-        Dim VectorData(0 To 1) As Byte
-        RawStream.Read(VectorData, 0, 2)
-        Return BitConverter.ToInt16(VectorData, 0)
+        Dim Bytes(0 To 1) As Byte
+        RawStream.Read(Bytes, 0, 2)
+        Return BitConverter.ToInt16(Bytes, 0)
     End Function
     Private Function ReadUShort() As UShort
-        Dim VectorData(0 To 1) As Byte
-        RawStream.Read(VectorData, 0, 2)
-        Return BitConverter.ToUInt16(VectorData, 0)
+        Dim Bytes(0 To 1) As Byte
+        RawStream.Read(Bytes, 0, 2)
+        Return BitConverter.ToUInt16(Bytes, 0)
     End Function
     Private Function ReadInteger() As Int32
-        Dim VectorData(0 To 3) As Byte
-        RawStream.Read(VectorData, 0, 4)
-        Return BitConverter.ToInt32(VectorData, 0)
+        Dim Bytes(0 To 3) As Byte
+        RawStream.Read(Bytes, 0, 4)
+        Return BitConverter.ToInt32(Bytes, 0)
     End Function
     Private Function ReadUInteger() As UInt32
-        Dim VectorData(0 To 3) As Byte
-        RawStream.Read(VectorData, 0, 4)
-        Return BitConverter.ToUInt32(VectorData, 0)
+        Dim Bytes(0 To 3) As Byte
+        RawStream.Read(Bytes, 0, 4)
+        Return BitConverter.ToUInt32(Bytes, 0)
     End Function
     Private Function ReadLong() As Int64
-        Dim VectorData(0 To 7) As Byte
-        RawStream.Read(VectorData, 0, 8)
-        Return BitConverter.ToInt64(VectorData, 0)
+        Dim Bytes(0 To 7) As Byte
+        RawStream.Read(Bytes, 0, 8)
+        Return BitConverter.ToInt64(Bytes, 0)
     End Function
     Private Function ReadULong() As UInt64
-        Dim VectorData(0 To 7) As Byte
-        RawStream.Read(VectorData, 0, 8)
-        Return BitConverter.ToUInt64(VectorData, 0)
+        Dim Bytes(0 To 7) As Byte
+        RawStream.Read(Bytes, 0, 8)
+        Return BitConverter.ToUInt64(Bytes, 0)
     End Function
     Private Function ReadSingle() As Single
-        Dim VectorData(0 To 3) As Byte
-        RawStream.Read(VectorData, 0, 4)
-        Return BitConverter.ToSingle(VectorData, 0)
+        Dim Bytes(0 To 3) As Byte
+        RawStream.Read(Bytes, 0, 4)
+        Return BitConverter.ToSingle(Bytes, 0)
     End Function
     ''' <summary>
     ''' The string has a 4-byte length prefix. That length includes one final byte, which is read
