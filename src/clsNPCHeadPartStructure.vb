@@ -151,7 +151,7 @@ Public Class clsNPCHeadPartStructure
     ''' Folds the skin and part scales into the vertices. Center and radius aren't touched and the
     ''' scales aren't reset, so a second call multiplies again; FixTransforms sets them to 1.
     ''' </summary>
-    Public Sub FixTransforms2()
+    Public Sub FoldScales()
 
         ' A non-null BSkin requires BSkinData; likewise Skin requires SkinData.
         If Not Me.BSkin Is Nothing Then
@@ -336,7 +336,7 @@ Public Class clsNPCHeadPartStructure
             Me.SkinData.SkinTransform.Translation = New clsVector3(0, 0, 0)
         End If
 
-        ' Any scale still on the part is dropped here; FixTransforms2 is what folds it into the
+        ' Any scale still on the part is dropped here; FoldScales is what folds it into the
         ' vertices.
         Me.Part.Rotation = New clsMatrix33(1, 0, 0, 0, 1, 0, 0, 0, 1)
         Me.Part.Scale = 1
