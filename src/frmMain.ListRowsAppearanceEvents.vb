@@ -6,26 +6,26 @@ Imports Microsoft.Xna.Framework
 Partial Public Class frmMain
   Inherits System.Windows.Forms.Form
 
-  Public Sub AddFaction(ByVal Index As UInteger, ByVal Rank As Byte)
+  Public Sub AddFaction(ByVal ID As UInteger, ByVal Rank As Byte)
     Dim FactionRow As Panel
     Dim FactionRowControls As Control.ControlCollection
-    Dim FactionCB As Label
+    Dim FactionLabel As Label
     Dim FactionRankSpinner As NumericUpDown
 
     FactionRow = GetNewUIFactionRow()
     FactionRowControls = FactionRow.Controls
     ' GetNewUIFactionRow must put the label at index 0 and the spinner at index 1; any other order
     ' makes these conversions fail.
-    FactionCB = FactionRowControls(0)
+    FactionLabel = FactionRowControls(0)
     FactionRankSpinner = FactionRowControls(1)
 
     ' This is a linear search over FACTs, and the last matching ID wins. With no match the label
     ' stays empty, the rank is not applied, and the row is still added.
     For I = 0 To FACTs.Count - 1
-      If Index = FACTs(I).ID Then
+      If ID = FACTs(I).ID Then
         ' The label shows the name plus the ID in eight hex digits, e.g. ID &H1A2B gives "Name
         ' [00001A2B]".
-        FactionCB.Text = FACTs(I).Value & " [" & Format(FACTs(I).ID, "X8") & "]"
+        FactionLabel.Text = FACTs(I).Value & " [" & Format(FACTs(I).ID, "X8") & "]"
         ' NumericUpDown.Value throws ArgumentOutOfRangeException when Rank lies outside the
         ' spinner's Minimum to Maximum.
         FactionRankSpinner.Value = Rank
@@ -41,99 +41,99 @@ Partial Public Class frmMain
   Public Sub AddFaction(ByVal SelectedItem As String, ByVal Rank As Byte)
     Dim FactionRow As Panel
     Dim FactionRowControls As Control.ControlCollection
-    Dim FactionCB As Label
+    Dim FactionLabel As Label
     Dim FactionRankSpinner As NumericUpDown
 
     FactionRow = GetNewUIFactionRow()
     FactionRowControls = FactionRow.Controls
-    FactionCB = FactionRowControls(0)
+    FactionLabel = FactionRowControls(0)
     FactionRankSpinner = FactionRowControls(1)
 
-    FactionCB.Text = SelectedItem
+    FactionLabel.Text = SelectedItem
     FactionRankSpinner.Value = Rank
     flpFactions.Controls.Add(FactionRow)
   End Sub
 
-  Public Sub AddSpell(ByVal Index As UInteger)
+  Public Sub AddSpell(ByVal ID As UInteger)
     Dim SpellRow As Panel
     Dim SpellRowControls As Control.ControlCollection
-    Dim SpellNameCB As Label
+    Dim SpellNameLabel As Label
 
     SpellRow = GetNewUISpellRow()
     SpellRowControls = SpellRow.Controls
-    SpellNameCB = SpellRowControls(0)
+    SpellNameLabel = SpellRowControls(0)
 
     ' Spell labels carry only the name, without the hex ID suffix used for factions and inventory.
     ' An unmatched ID leaves the label empty.
     For I = 0 To SPELs.Count - 1
-      If Index = SPELs(I).ID Then
-        SpellNameCB.Text = SPELs(I).Value
+      If ID = SPELs(I).ID Then
+        SpellNameLabel.Text = SPELs(I).Value
       End If
     Next
     flpSpells.Controls.Add(SpellRow)
   End Sub
 
-  Public Sub AddSpell(ByVal ID As String)
+  Public Sub AddSpell(ByVal SelectedItem As String)
     Dim SpellRow As Panel
     Dim SpellRowControls As Control.ControlCollection
-    Dim SpellNameCB As Label
+    Dim SpellNameLabel As Label
 
     SpellRow = GetNewUISpellRow()
     SpellRowControls = SpellRow.Controls
-    SpellNameCB = SpellRowControls(0)
+    SpellNameLabel = SpellRowControls(0)
 
-    SpellNameCB.Text = ID
+    SpellNameLabel.Text = SelectedItem
     flpSpells.Controls.Add(SpellRow)
   End Sub
 
-  Public Sub AddAIPack(ByVal Index As UInteger)
+  Public Sub AddAIPack(ByVal ID As UInteger)
     Dim PackageRow As Panel
     Dim PackageRowControls As Control.ControlCollection
-    Dim PackageCB As Label
+    Dim PackageLabel As Label
 
     PackageRow = GetNewUIAIPackRow()
     PackageRowControls = PackageRow.Controls
-    PackageCB = PackageRowControls(0)
+    PackageLabel = PackageRowControls(0)
 
     ' Package labels carry only the name. An unmatched ID leaves the label empty and still adds
     ' the row.
     For I = 0 To PACKs.Count - 1
-      If Index = PACKs(I).ID Then
-        PackageCB.Text = PACKs(I).Value
+      If ID = PACKs(I).ID Then
+        PackageLabel.Text = PACKs(I).Value
       End If
     Next
 
     flpAIPacks.Controls.Add(PackageRow)
   End Sub
 
-  Public Sub AddAIPack(ByVal ID As String)
+  Public Sub AddAIPack(ByVal SelectedItem As String)
     Dim PackageRow As Panel
     Dim PackageRowControls As Control.ControlCollection
-    Dim PackageCB As Label
+    Dim PackageLabel As Label
 
     PackageRow = GetNewUIAIPackRow()
     PackageRowControls = PackageRow.Controls
-    PackageCB = PackageRowControls(0)
+    PackageLabel = PackageRowControls(0)
 
-    PackageCB.Text = ID
+    PackageLabel.Text = SelectedItem
 
     flpAIPacks.Controls.Add(PackageRow)
   End Sub
 
-  Public Sub AddInventory(ByVal Index As UInteger, ByVal ItemCount As UInteger)
+  Public Sub AddInventory(ByVal ID As UInteger, ByVal ItemCount As UInteger)
     Dim InventoryRow As Panel
     Dim InventoryRowControls As Control.ControlCollection
-    Dim InventoryItemCB As Label
+    Dim InventoryItemLabel As Label
     Dim InventoryItemCount As NumericUpDown
 
     InventoryRow = GetNewUIInventoryRow()
     InventoryRowControls = InventoryRow.Controls
-    InventoryItemCB = InventoryRowControls(0)
+    InventoryItemLabel = InventoryRowControls(0)
     InventoryItemCount = InventoryRowControls(1)
 
     For I = 0 To ITEMs.Count - 1
-      If Index = ITEMs(I).ID Then
-        InventoryItemCB.Text = ITEMs(I).Value & " [" & Format(ITEMs(I).ID, "X8") & "]"
+      If ID = ITEMs(I).ID Then
+        InventoryItemLabel.Text = ITEMs(I).Value & " [" & Format(ITEMs(I).ID, "X8") & "]"
         ' The count is applied only when the ID matches; otherwise the spinner keeps its default
         ' value.
         InventoryItemCount.Value = ItemCount
@@ -143,18 +143,18 @@ Partial Public Class frmMain
     flpInventory.Controls.Add(InventoryRow)
   End Sub
 
-  Public Sub AddInventory(ByVal ID As String, ByVal ItemCount As UInteger)
+  Public Sub AddInventory(ByVal SelectedItem As String, ByVal ItemCount As UInteger)
     Dim InventoryRow As Panel
     Dim InventoryRowControls As Control.ControlCollection
-    Dim InventoryItemCB As Label
+    Dim InventoryItemLabel As Label
     Dim InventoryItemCount As NumericUpDown
 
     InventoryRow = GetNewUIInventoryRow()
     InventoryRowControls = InventoryRow.Controls
-    InventoryItemCB = InventoryRowControls(0)
+    InventoryItemLabel = InventoryRowControls(0)
     InventoryItemCount = InventoryRowControls(1)
 
-    InventoryItemCB.Text = ID
+    InventoryItemLabel.Text = SelectedItem
     ' Here the count is applied without any lookup, and it throws if it lies outside the spinner's
     ' range.
     InventoryItemCount.Value = ItemCount
@@ -288,7 +288,7 @@ Partial Public Class frmMain
   End Sub
 
   Private Sub cboAHead_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAHead.SelectedIndexChanged
-    Dim CurrentNPCRecord As clsTES5Mod.clsRecord
+    Dim HeadSourceRecord As clsTES5Mod.clsRecord
 
     ' A cleared list reports -1. There is nothing to load then, and returning here leaves the
     ' event hookup unchanged.
@@ -314,9 +314,9 @@ Partial Public Class frmMain
       UpdateEyesColorStructure()
       UpdateHairColorStructure()
     Else
-      CurrentNPCRecord = GetNPCRecord(GetEDID(cboAHead.SelectedItem))
-      Call SetAppearanceInputUIs(CurrentNPCRecord)
-      UpdateHead(CurrentNPCRecord.ID, True)
+      HeadSourceRecord = GetNPCRecord(GetEDID(cboAHead.SelectedItem))
+      Call SetAppearanceInputUIs(HeadSourceRecord)
+      UpdateHead(HeadSourceRecord.ID, True)
     End If
     EnableAppearanceControls()
     If gdcPreviewPanel.CurrentModel Is Nothing Then
