@@ -66,7 +66,7 @@ Partial Public Class frmMain
                 Loop
                 Dim Group As clsTES5Mod.clsGroup
                 Dim Record As clsTES5Mod.clsRecord
-                Dim RecordsCounter As UInteger
+                Dim RecordBytesRead As UInteger
                 Try
                     ' Read entire ESP and extract external NPCs.
                     ExternalNPCs = New List(Of clsTES5Mod.clsRecord)
@@ -80,15 +80,15 @@ Partial Public Class frmMain
                         Group = ModFile.GetGroup()
                         Select Case Group.Label
                             Case "NPC_"
-                                RecordsCounter = 0
+                                RecordBytesRead = 0
                                 ' GroupSize counts the group's own 24-byte header, which GetGroup
                                 ' has already read, so only GroupSize - 24 bytes of records
                                 ' remain. Each record takes a 24-byte header plus RecordSize. For
                                 ' example, GroupSize 272 holds two records with RecordSize 100: 24
                                 ' + 2 * (24 + 100) = 272.
-                                While RecordsCounter < (Group.GroupSize - 24)
+                                While RecordBytesRead < (Group.GroupSize - 24)
                                     ExternalNPCs.Add(ModFile.GetExternalNPCRecord)
-                                    RecordsCounter += 24 + ExternalNPCs.Last.RecordSize
+                                    RecordBytesRead += 24 + ExternalNPCs.Last.RecordSize
                                 End While
                             Case Else
                                 ' Skips the body of any group that is not NPC_. The 24-byte header
