@@ -21,14 +21,14 @@ Partial Public Class frmMain
                         ' A missing Data\Strings\ under the derived root gives no files, so the
                         ' strings dialog follows.
                         Dim StringsFiles() As String = If(IO.Directory.Exists(SkyrimInstalledPath & "Data\Strings\"), IO.Directory.GetFiles(SkyrimInstalledPath & "Data\Strings\"), New String() {})
-                        Dim TempString As String
+                        Dim FileName As String
 
                         ' The name is lowercased before the match, so case is ignored. When
                         ' several language files are present, the first one GetFiles returns is
                         ' taken.
                         For FileIndex As Integer = 0 To StringsFiles.Length - 1
-                            TempString = StringsFiles(FileIndex).Substring(StringsFiles(FileIndex).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
-                            If TempString.StartsWith("skyrim_") And TempString.EndsWith(".strings") Then
+                            FileName = StringsFiles(FileIndex).Substring(StringsFiles(FileIndex).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
+                            If FileName.StartsWith("skyrim_") And FileName.EndsWith(".strings") Then
                                 SkyrimStringsPath = StringsFiles(FileIndex)
                                 Exit For
                             End If
@@ -201,7 +201,7 @@ Partial Public Class frmMain
         tkbAHairFixLeftRight.Value = 0
         MouseDrag = False
     End Sub
-    Private Sub tkbAHairInOut_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles tkbAHairFixInOut.MouseDown
+    Private Sub tkbAHairFixInOut_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles tkbAHairFixInOut.MouseDown
         tkbAHairFixInOut.Capture = True
         MouseStartValue = nudAHairFixInOut.Value
         MouseDrag = True
