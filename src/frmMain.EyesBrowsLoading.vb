@@ -54,14 +54,14 @@ Partial Public Class frmMain
 
         If Me.cboABrows.SelectedIndex = 0 Then Return
 
-        Dim BrowsColorHDPT As clsTES5Mod.clsHDPT = Me.HDPTs.GetHDPT(Me.cboABrows.SelectedItem)
-        If Not BrowsColorHDPT.NifPath Is Nothing Then
-            Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Add(Me.GetHDPTStructure(BrowsColorHDPT, ""))
+        Dim BrowsHDPT As clsTES5Mod.clsHDPT = Me.HDPTs.GetHDPT(Me.cboABrows.SelectedItem)
+        If Not BrowsHDPT.NifPath Is Nothing Then
+            Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Add(Me.GetHDPTStructure(BrowsHDPT, ""))
             Me.UpdateBones(Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Last)
-            Me.UpdateMorphs(Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Last, BrowsColorHDPT, False)
+            Me.UpdateMorphs(Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Last, BrowsHDPT, False)
         End If
-        For i As Integer = 0 To BrowsColorHDPT.PartsID.Count - 1
-            Dim Part As clsTES5Mod.clsHDPT = Me.HDPTs.GetHDPT(BrowsColorHDPT.PartsID(i))
+        For i As Integer = 0 To BrowsHDPT.PartsID.Count - 1
+            Dim Part As clsTES5Mod.clsHDPT = Me.HDPTs.GetHDPT(BrowsHDPT.PartsID(i))
             Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Add(Me.GetHDPTStructure(Part, ""))
             Me.UpdateBones(Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Last)
             Me.UpdateMorphs(Me.gdcPreviewPanel.CurrentModel.ModelStructure.BrowsPartsStructure.Last, Part, False)
@@ -79,7 +79,7 @@ Partial Public Class frmMain
     Public Sub LoadPaths()
         Try
             Dim RegKey As Microsoft.Win32.RegistryKey
-            ' A missing key or value raises an exception, which leaves the path Nothing.
+            ' A missing key throws and a missing value reads as Nothing; both leave the path Nothing.
             ' Directory.Exists(Nothing) returns False, so the user is then asked for the file.
             RegKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Bethesda Softworks\Skyrim")
             SkyrimInstalledPath = RegKey.GetValue("Installed Path")
@@ -98,8 +98,8 @@ Partial Public Class frmMain
                     For Each item In IO.Directory.GetFiles(SkyrimInstalledPath & "Data\Strings\")
                         ' The match ignores case, and the first skyrim_*.strings file found wins.
                         ' GetFiles gives no guaranteed order.
-                        Dim Tester As String = item.Substring(item.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
-                        If Tester.StartsWith("skyrim_") And Tester.EndsWith(".strings") Then
+                        Dim FileName As String = item.Substring(item.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1).ToLower
+                        If FileName.StartsWith("skyrim_") And FileName.EndsWith(".strings") Then
                             SkyrimStringsPath = item
                             Exit For
                         End If
@@ -155,7 +155,7 @@ Retry:
         Dim Count As UInteger = Reader.ReadUInteger()
         ' Reading this field moves the stream onto the first directory entry; the value itself is
         ' not needed.
-        Dim Other As UInteger = Reader.ReadUInteger() 'Set to skip the data size for the read all strings loop
+        Dim DataSize As UInteger = Reader.ReadUInteger() 'Set to skip the data size for the read all strings loop
         ' The string data block starts after an 8-byte header (count and data size) and a
         ' directory of 8 bytes per entry, so 100 entries put it at 8 + 100 * 8 = 808.
         Dim UnicodeDataPos As UInteger = (8 + (Count * 8))
@@ -189,8 +189,7 @@ Retry:
         Dim Reader As clsTES5ModFile = e.Argument
 
         Dim ReturnNPCs As New List(Of clsTES5Mod.clsRecord)
-        ' This is filled in the HDPT case, not the SHOU case.
-        Dim ReturnSHOUs As New clsTES5Mod.clsHDPTs
+        Dim ReturnHDPTs As New clsTES5Mod.clsHDPTs
         Dim ReturnFACTs As New List(Of clsTES5Mod.clsListItem)
         Dim ReturnCLFMs As New clsTES5Mod.clsCLFMs
         Dim ReturnVTYPs As New List(Of clsTES5Mod.clsListItem)
@@ -322,10 +321,10 @@ Retry:
                     Dim RecordSize As UInteger
                     Do While LoopCount < (CurrentGroup.GroupSize - (24))
                         RecordSize = 0
-                        ReturnSHOUs.Items.Add(Reader.GetHDPTRecord(RecordSize))
+                        ReturnHDPTs.Items.Add(Reader.GetHDPTRecord(RecordSize))
                         LoopCount += 24 + RecordSize
                     Loop
-                    ReturnSHOUs.Items.Sort(AddressOf Sort_HDPT)
+                    ReturnHDPTs.Items.Sort(AddressOf Sort_HDPT)
                 Case "NPC_"
                     Me.bgwLoadESM.ReportProgress(0, "NPCs")
                     Dim LoopCount As UInteger = 0
@@ -342,7 +341,7 @@ Retry:
         ReturnITEMs.Sort(AddressOf Sort_GenericListItem)
         ' The reader comes back with the lists, as the strings stage does with {list, reader}, so
         ' the order of this array is what callers index by.
-        e.Result = New Object() {Reader, ReturnNPCs, ReturnSHOUs, ReturnFACTs, ReturnCLFMs, ReturnVTYPs, ReturnRACEs, ReturnITEMs, ReturnPACKs, ReturnCLASs, ReturnCSTYs, ReturnOTFTs, ReturnTXSTs, ReturnSPELLs}
+        e.Result = New Object() {Reader, ReturnNPCs, ReturnHDPTs, ReturnFACTs, ReturnCLFMs, ReturnVTYPs, ReturnRACEs, ReturnITEMs, ReturnPACKs, ReturnCLASs, ReturnCSTYs, ReturnOTFTs, ReturnTXSTs, ReturnSPELLs}
     End Sub
 #End Region
 
