@@ -21,12 +21,10 @@ Partial Public Class frmMain
         Return SourceNif
     End Function
     Public Function GetNPCNif(ID As UInteger) As clsNif
-        Dim NPCFile As String
         ' The name must match the archive entry exactly, as eight lowercase hex digits with
         ' leading zeros. For example, ID &H1A2B gives "00001a2b.nif". The other overload compares
         ' FileName as given, without lowercasing.
-        NPCFile = ID.ToString("x8") & ".nif"
-        Return GetNPCNif(NPCFile)
+        Return GetNPCNif(ID.ToString("x8") & ".nif")
     End Function
     Public Function GetNPCNif(FileName As String) As clsNif
         Dim SourceModFile As clsTES5ModFile
