@@ -638,12 +638,12 @@ Partial Public Class frmMain
         cboAHairFixPart.Items.Add("--NONE--")
         ' Reads the first four bytes of CurrentNPCCustomizations as one UInt32, so that array must
         ' hold at least four bytes.
-        Dim Bytes As UInt32 = BitConverter.ToUInt32(CurrentNPCCustomizations, 0)
+        Dim CustomizationFlags As UInt32 = BitConverter.ToUInt32(CurrentNPCCustomizations, 0)
         For i As Integer = 0 To gdcPreviewPanel.CurrentModel.ModelStructure.HairPartsStructure.Count - 1
             ' Hair part i is flagged external when bit 7+i of the customization word is set, so
             ' part 0 tests 128 and part 1 tests 256. Flagged parts are also listed for the hair
             ' fix choice.
-            If Bytes And 2 ^ (7 + i) Then
+            If CustomizationFlags And 2 ^ (7 + i) Then
                 gdcPreviewPanel.CurrentModel.ModelStructure.HairPartsStructure(i).External = True
                 cboAHairFixPart.Items.Add(gdcPreviewPanel.CurrentModel.ModelStructure.HairPartsStructure(i).Name)
             End If
