@@ -257,12 +257,12 @@ Partial Public Class frmMain
     ''' Appends to cboNPCs without clearing it, so a second call lists every NPC twice.
     ''' </summary>
     Private Sub PopulateNPCsFromRecords()
-        Dim FormID, EditorID As String
+        Dim FullName, EditorID As String
 
         ' Add all the NPC names and Editor IDs to the selection combo box.
         For x As Integer = 0 To NPCs.Count - 1
             ' Reset all the entry information for reuse.
-            FormID = ""
+            FullName = ""
             EditorID = ""
 
             ' A record is listed only if it has both a non-empty FULL field and a non-empty EDID
@@ -270,16 +270,15 @@ Partial Public Class frmMain
             For y As Integer = 0 To NPCs(x).Fields.Count - 1
                 ' Get the full name of the NPC if it has one.
                 If NPCs(x).Fields(y).FieldType = "FULL" Then
-                    ' FormID holds the FULL name text, not a form ID. A later FULL field seen
-                    ' before the EDID overwrites an earlier one.
-                    FormID = GetString(NPCs(x).Fields(y).Data)
+                    ' A later FULL field seen before the EDID overwrites an earlier one.
+                    FullName = GetString(NPCs(x).Fields(y).Data)
                 ElseIf NPCs(x).Fields(y).FieldType = "EDID" Then
                     ' Get the Editor ID of the NPC.
                     EditorID = NPCs(x).Fields(y).Data
                 End If
-                If FormID <> "" And EditorID <> "" Then
+                If FullName <> "" And EditorID <> "" Then
                     ' Once you have all the information you need (whenever that is), add it and exit.
-                    cboNPCs.Items.Add(FormID & " [" & EditorID & "]")
+                    cboNPCs.Items.Add(FullName & " [" & EditorID & "]")
                     Exit For
                 End If
             Next
