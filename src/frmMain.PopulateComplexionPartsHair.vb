@@ -173,11 +173,11 @@ Partial Public Class frmMain
                                 ' matching file, so a part matched by several files is listed
                                 ' several times. With the box checked, a part with no NifPath is
                                 ' never listed.
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
                                     ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -195,11 +195,11 @@ Partial Public Class frmMain
                             If CurrentHDPT.EDID.Contains(ReversedGender) Then Continue For
                             If chkAHairE.Checked = True Then
                                 If CurrentHDPT.NifPath Is Nothing Then Continue For
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
                                     ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -214,11 +214,11 @@ Partial Public Class frmMain
                             If Not (CurrentHDPT.EDID.Contains("Nord") Or CurrentHDPT.EDID.Contains("Imperial") Or CurrentHDPT.EDID.Contains("Redguard") Or CurrentHDPT.EDID.Contains("Elder")) Then Continue For
                             If chkAHairE.Checked = True Then
                                 If CurrentHDPT.NifPath Is Nothing Then Continue For
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
                                     ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -228,11 +228,11 @@ Partial Public Class frmMain
                             If Not CurrentHDPT.EDID.Contains(DesiredRaceName) Then Continue For
                             If chkAHairE.Checked = True Then
                                 If CurrentHDPT.NifPath Is Nothing Then Continue For
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To HairList.Length - 1
                                     ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -251,11 +251,11 @@ Partial Public Class frmMain
                             If Not CurrentHDPT.EDID.Contains("Khajiit") Then Continue For
                             If chkAFacialHairE.Checked = True Then
                                 If CurrentHDPT.NifPath Is Nothing Then Continue For
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To FacialHairList.Length - 1
                                     ListCheck = FacialHairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAFacialHair.Items.Add(CurrentHDPT.EDID)
@@ -267,11 +267,11 @@ Partial Public Class frmMain
                             If Not CurrentHDPT.EDID.Contains("Human") Then Continue For
                             If chkAFacialHairE.Checked = True Then
                                 If CurrentHDPT.NifPath Is Nothing Then Continue For
-                                Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                                Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                                 Dim ListCheck As String
                                 For FLIndex = 0 To FacialHairList.Length - 1
                                     ListCheck = FacialHairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                                    If ListCheck.Contains(EditorID) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
+                                    If ListCheck.Contains(MeshPath) Then cboAFacialHair.Items.Add(CurrentHDPT.EDID)
                                 Next
                             Else
                                 cboAFacialHair.Items.Add(CurrentHDPT.EDID)
@@ -380,11 +380,11 @@ Partial Public Class frmMain
                     If Not CurrentHDPT.EDID.Contains(CurrentGender) Then Continue For
                     If chkAHairE.Checked = True Then
                         If CurrentHDPT.NifPath Is Nothing Then Continue For
-                        Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                        Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
                             ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                            If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                            If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
                         cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -399,11 +399,11 @@ Partial Public Class frmMain
                     If CurrentHDPT.EDID.Contains(ReversedGender) Then Continue For
                     If chkAHairE.Checked = True Then
                         If CurrentHDPT.NifPath Is Nothing Then Continue For
-                        Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                        Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
                             ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                            If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                            If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
                         cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -415,11 +415,11 @@ Partial Public Class frmMain
                     If Not (CurrentHDPT.EDID.Contains("Nord") Or CurrentHDPT.EDID.Contains("Imperial") Or CurrentHDPT.EDID.Contains("Redguard") Or CurrentHDPT.EDID.Contains("Elder")) Then Continue For
                     If chkAHairE.Checked = True Then
                         If CurrentHDPT.NifPath Is Nothing Then Continue For
-                        Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                        Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
                             ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                            If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                            If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
                         cboAHair.Items.Add(CurrentHDPT.EDID)
@@ -429,11 +429,11 @@ Partial Public Class frmMain
                     If Not CurrentHDPT.EDID.Contains(DesiredRaceName) Then Continue For
                     If chkAHairE.Checked = True Then
                         If CurrentHDPT.NifPath Is Nothing Then Continue For
-                        Dim EditorID As String = CurrentHDPT.NifPath.ToLower
+                        Dim MeshPath As String = CurrentHDPT.NifPath.ToLower
                         Dim ListCheck As String
                         For FLIndex = 0 To HairList.Length - 1
                             ListCheck = HairList(FLIndex).Replace(IO.Path.DirectorySeparatorChar, "\").ToLower
-                            If ListCheck.Contains(EditorID) Then cboAHair.Items.Add(CurrentHDPT.EDID)
+                            If ListCheck.Contains(MeshPath) Then cboAHair.Items.Add(CurrentHDPT.EDID)
                         Next
                     Else
                         cboAHair.Items.Add(CurrentHDPT.EDID)
