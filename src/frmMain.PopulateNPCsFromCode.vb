@@ -34,7 +34,7 @@ Partial Public Class frmMain
         cboNPCs.Items.Add("Adonato Leotelli [AdonatoLeotelli]")
         cboNPCs.Items.Add("Adrianne Avenicci [AdrianneAvenicci]")
         cboNPCs.Items.Add("Aduri Sarethi [AduriSarethi]")
-        ' From here on, many display names repeat. There are eleven "Adventurer" entries in a row,
+        ' From here on, many display names repeat. There are 13 "Adventurer" entries in a row,
         ' so only the bracketed identifier tells them apart.
         cboNPCs.Items.Add("Advard [dunPOISlaughterFisherman01]")
         cboNPCs.Items.Add("Adventurer [dunChillwindAdventurer01]")
@@ -2075,7 +2075,7 @@ Partial Public Class frmMain
         cboNPCs.Items.Add("Vampire Fledgling [EncVampire00Template]")
         cboNPCs.Items.Add("Vampire Mistwalker [EncVampire03Template]")
         cboNPCs.Items.Add("Vampire Nightstalker [EncVampire04Template]")
-        ' This is the largest block with a single shared name: 34 "Vampire's Thrall" entries.
+        ' This block of 34 "Vampire's Thrall" entries shares a single name.
         ' Picking the right one depends entirely on the identifier suffix.
         cboNPCs.Items.Add("Vampire's Thrall [LvlVampireThrallConjurer]")
         cboNPCs.Items.Add("Vampire's Thrall [LvlVampireThrallMelee1H]")
