@@ -1,4 +1,4 @@
-''' <summary>Jobs 7 and 8: Create Mod, Load from File and Restore Selection.</summary>
+''' <summary>Create Mod, Load from File and Restore Selection.</summary>
 Public Class CreateModTests
 
     <Fact>

@@ -1,6 +1,6 @@
 Imports Microsoft.Xna.Framework
 
-''' <summary>Jobs 4 to 6: the NPC's lists, its appearance and the head preview.</summary>
+''' <summary>The NPC's lists, its appearance and the head preview.</summary>
 Public Class EditTests
 
     ' Mono's ToolTip.Show keeps a balloon's text as its target's tool tip while the pointer is over the target.

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 3: start, locate the game files by hand, choose an NPC.</summary>
+''' <summary>Start, locating the game files by hand, choosing an NPC.</summary>
 Public Class JobTests
 
     <Fact>
