@@ -160,7 +160,7 @@ Public Class EsmTests
         ' bgwLoadStrings_DoWork
         Dim ReturnList As New List(Of clsString)
         Dim Count As UInteger = Reader.ReadUInteger()
-        Dim Other As UInteger = Reader.ReadUInteger()
+        Dim DataSize As UInteger = Reader.ReadUInteger()
         Dim UnicodeDataPos As UInteger = (8 + (Count * 8))
         For i As Integer = 0 To Count - 1
             ReturnList.Add(Reader.GetString(UnicodeDataPos))

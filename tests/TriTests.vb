@@ -14,8 +14,7 @@ Public Class TriTests
     <Fact>
     Public Sub GetTri_FromBytes_ReadsEverySection()
         ' GetTri(FilePath) of frmMain: the archive entry's inflated bytes.
-        Dim SourceTri As New clsTri
-        Dim Tri As clsTri = SourceTri.GetTri("actors\character\character assets\head.tri", TwoMorphTri())
+        Dim Tri As clsTri = New clsTri().GetTri("actors\character\character assets\head.tri", TwoMorphTri())
         Assert.Equal("FRTRI", Tri.Signature)
         Assert.Equal("003", Tri.Version)
         Assert.Equal("actors\character\character assets\head.tri", Tri.SourcePath)
