@@ -1,6 +1,6 @@
 ' Stand-in for the game's own mesh files (.nif in the meshes archive and the loose facegen files):
 ' writes small Skyrim NIF files (NIF 20.2.0.7, user version 12, BS version 83) from nif.xml's field
-' layouts (shared/formats/nif.xml, skyrim-blocks.txt), not from the editor's NIF classes.
+' layouts, not from the editor's NIF classes.
 '
 ' API (namespace GameData):
 '   NifShape                                  one skinned shape (plain inputs, public fields):
