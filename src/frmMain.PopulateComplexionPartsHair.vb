@@ -240,7 +240,7 @@ Partial Public Class frmMain
 
                     End Select
 
-                Case 4 'Facial Hair
+                Case clsTES5Mod.HDPTTypes.FacialHair
 
                     ' Female characters get no facial hair entries for any race. This check runs
                     ' before the race is looked at.

@@ -29,7 +29,7 @@ Partial Public Class frmMain
                             Me.cboAEyesColor.SelectedItem = HDPT.EDID
                         Case 3
                             Me.cboAHair.SelectedItem = HDPT.EDID
-                        Case 4
+                        Case clsTES5Mod.HDPTTypes.FacialHair
                             Me.cboAFacialHair.SelectedItem = HDPT.EDID
                         Case 5
                             Me.cboAMarks.SelectedItem = HDPT.EDID

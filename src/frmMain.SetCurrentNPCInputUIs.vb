@@ -162,7 +162,7 @@ Partial Public Class frmMain
                             cboAEyesColor.SelectedItem = CurrentHDPT.EDID
                         Case 3
                             cboAHair.SelectedItem = CurrentHDPT.EDID
-                        Case 4
+                        Case clsTES5Mod.HDPTTypes.FacialHair
                             cboAFacialHair.SelectedItem = CurrentHDPT.EDID
                         Case 5
                             cboAMarks.SelectedItem = CurrentHDPT.EDID
