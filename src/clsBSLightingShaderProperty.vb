@@ -2,8 +2,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The fields after LightingEffect2 are in the file only for their shader type: 1 environment
-''' map, 5 skin tint, 6 hair tint (T6Unknown), 7 max passes and scale, 11 parallax, 14
-''' sparkle, 16 eye.
+''' map, 5 skin tint, 6 hair tint, 7 max passes and scale, 11 parallax, 14 sparkle,
+''' 16 eye.
 ''' </summary>
 Public Class clsBSLightingShaderProperty
 
@@ -30,10 +30,7 @@ Public Class clsBSLightingShaderProperty
 
     Public EnvironmentMapScale As Single
     Public SkinTintColor As New clsColor3
-    ''' <summary>
-    ''' Hair tint colour (shader type 6).
-    ''' </summary>
-    Public T6Unknown As New clsColor3
+    Public HairTintColor As New clsColor3
     Public MaxPasses As Single
     Public Scale As Single
     Public ParallaxInnerLayerThickness As Single
@@ -71,7 +68,7 @@ Public Class clsBSLightingShaderProperty
         NewShader.EmissiveColor = CloneColor(Me.EmissiveColor)
         NewShader.SpecularColor = CloneColor(Me.SpecularColor)
         NewShader.SkinTintColor = CloneColor(Me.SkinTintColor)
-        NewShader.T6Unknown = CloneColor(Me.T6Unknown)
+        NewShader.HairTintColor = CloneColor(Me.HairTintColor)
         NewShader.ParallaxInnerLayerTextureScale = CloneTexCoord(Me.ParallaxInnerLayerTextureScale)
         NewShader.SparkleParameters = DirectCast(Me.SparkleParameters.Clone, Single())
         NewShader.LeftEyeReflectionCenter = Me.LeftEyeReflectionCenter.Clone

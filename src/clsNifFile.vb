@@ -752,7 +752,7 @@ Public Class clsNifFile
             Case 5
                 Shader.SkinTintColor = ReadColor3()
             Case 6
-                Shader.T6Unknown = ReadColor3()
+                Shader.HairTintColor = ReadColor3()
             Case 7
                 Shader.MaxPasses = Reader.ReadSingle
                 Shader.Scale = Reader.ReadSingle
@@ -799,7 +799,7 @@ Public Class clsNifFile
             Case 5
                 WriteColor3(Shader.SkinTintColor)
             Case 6
-                WriteColor3(Shader.T6Unknown)
+                WriteColor3(Shader.HairTintColor)
             Case 7
                 Writer.Write(Shader.MaxPasses)
                 Writer.Write(Shader.Scale)

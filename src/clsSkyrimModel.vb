@@ -23,16 +23,16 @@ Public Class clsSkyrimModel
     Public Function GetHairColor() As clsColor3
         For n As Int32 = 0 To ModelStructure.HairPartsStructure.Count - 1
             If ModelStructure.HairPartsStructure(n).DrawRank = 3 Or ModelStructure.HairPartsStructure(n).DrawRank = 5 Or ModelStructure.HairPartsStructure(n).DrawRank = 6 Then
-                Return ModelStructure.HairPartsStructure(n).Shader.T6Unknown
+                Return ModelStructure.HairPartsStructure(n).Shader.HairTintColor
             End If
         Next
         ' This loop never reaches its second pass; it returns the first facial-hair part's
         ' colour whenever the list is non-empty.
         For n As Int32 = 0 To ModelStructure.FacialHairPartsStructure.Count - 1
-            Return ModelStructure.FacialHairPartsStructure(n).Shader.T6Unknown
+            Return ModelStructure.FacialHairPartsStructure(n).Shader.HairTintColor
         Next
         For n As Int32 = 0 To ModelStructure.BrowsPartsStructure.Count - 1
-            Return ModelStructure.BrowsPartsStructure(n).Shader.T6Unknown
+            Return ModelStructure.BrowsPartsStructure(n).Shader.HairTintColor
         Next
         Return ModelStructure.HairColor
     End Function
@@ -93,7 +93,7 @@ Public Class clsSkyrimModel
                 ' Rank 1 is painted with the colour even though GetHairColor never reads rank
                 ' 1; parts of any other rank keep their own colour.
                 If ModelStructure.HairPartsStructure(n).DrawRank = 1 Or ModelStructure.HairPartsStructure(n).DrawRank = 3 Or ModelStructure.HairPartsStructure(n).DrawRank = 5 Or ModelStructure.HairPartsStructure(n).DrawRank = 6 Then
-                    ModelStructure.HairPartsStructure(n).Shader.T6Unknown = ModelStructure.HairColor
+                    ModelStructure.HairPartsStructure(n).Shader.HairTintColor = ModelStructure.HairColor
                 End If
                 HairPartMeshes.Add(New clsMesh(ModelStructure.HairPartsStructure(n), GraphicsControl))
             Next
@@ -104,7 +104,7 @@ Public Class clsSkyrimModel
         If ModelStructure.FacialHairPartsStructure.Count > 0 Then
             If ModelStructure.HairColor Is Nothing Then ModelStructure.HairColor = GetHairColor()
             For n As Int32 = 0 To ModelStructure.FacialHairPartsStructure.Count - 1
-                ModelStructure.FacialHairPartsStructure(n).Shader.T6Unknown = ModelStructure.HairColor
+                ModelStructure.FacialHairPartsStructure(n).Shader.HairTintColor = ModelStructure.HairColor
                 FacialHairPartMeshes.Add(New clsMesh(ModelStructure.FacialHairPartsStructure(n), GraphicsControl))
             Next
         End If
@@ -124,7 +124,7 @@ Public Class clsSkyrimModel
         If ModelStructure.BrowsPartsStructure.Count > 0 Then
             If ModelStructure.HairColor Is Nothing Then ModelStructure.HairColor = GetHairColor()
             For n As Int32 = 0 To ModelStructure.BrowsPartsStructure.Count - 1
-                ModelStructure.BrowsPartsStructure(n).Shader.T6Unknown = ModelStructure.HairColor
+                ModelStructure.BrowsPartsStructure(n).Shader.HairTintColor = ModelStructure.HairColor
                 BrowsPartMeshes.Add(New clsMesh(ModelStructure.BrowsPartsStructure(n), GraphicsControl))
             Next
         End If

@@ -26,7 +26,7 @@ Public Class clsTri
     Public Unknown5 As UInt32
     Public Unknown6 As UInt32
     Public Vertices As New List(Of clsVector3)
-    Public ModifierVectices As New List(Of clsVector3)
+    Public ModifierVertices As New List(Of clsVector3)
     Public Triangles As New List(Of clsTriangle)
     Public UVMaps As New List(Of clsTexCoord)
     Public UVTriangles As New List(Of clsTriangle)
@@ -217,7 +217,7 @@ Public Class clsTri
         Result.Unknown6 = ReadUInteger()
 
         ReadVertices(Result.Vertices, Result.VertexCount)
-        ReadVertices(Result.ModifierVectices, Result.ModifierVertexCount)
+        ReadVertices(Result.ModifierVertices, Result.ModifierVertexCount)
 
         ReadTriangles(Result.Triangles, Result.TriangleCount)
 
@@ -283,7 +283,7 @@ Public Class clsTri
         Result.Unknown6 = ReadUInteger()
 
         ReadVertices(Result.Vertices, Result.VertexCount)
-        ReadVertices(Result.ModifierVectices, Result.ModifierVertexCount)
+        ReadVertices(Result.ModifierVertices, Result.ModifierVertexCount)
 
         ReadTriangles(Result.Triangles, Result.TriangleCount)
 

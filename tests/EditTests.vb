@@ -114,8 +114,8 @@ Public Class EditTests
                 Form.cboAHairColor.SelectedItem = "HairColor11Black"
                 With Form.gdcPreviewPanel.CurrentModel.ModelStructure
                     Assert.Equal(20 / 127.5, .HairColor.R, 3)
-                    Assert.Same(.HairColor, .HairPartsStructure(0).Shader.T6Unknown)
-                    Assert.Same(.HairColor, .BrowsPartsStructure(0).Shader.T6Unknown)
+                    Assert.Same(.HairColor, .HairPartsStructure(0).Shader.HairTintColor)
+                    Assert.Same(.HairColor, .BrowsPartsStructure(0).Shader.HairTintColor)
                 End With
                 Form.cboAGender.SelectedItem = "Male"
                 Assert.Equal("MaleHeadNord", Form.gdcPreviewPanel.CurrentModel.ModelStructure.HeadStructure.Name)

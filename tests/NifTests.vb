@@ -28,7 +28,7 @@ Public Class NifTests
         Assert.Equal(131, CInt(Part.BSkin.Partitions(1).BodyPart))
         Assert.Equal(2, Part.BSkinPartition.Partitions.Count)
         Assert.Equal("textures\HairTest_msn.dds", Part.ShaderTexture.Textures(1))
-        Assert.Equal({0.5F, 0.25F, 0.125F}, {Part.Shader.T6Unknown.R, Part.Shader.T6Unknown.G, Part.Shader.T6Unknown.B})
+        Assert.Equal({0.5F, 0.25F, 0.125F}, {Part.Shader.HairTintColor.R, Part.Shader.HairTintColor.G, Part.Shader.HairTintColor.B})
         Assert.Equal(4844, CInt(Part.Alpha.Flags))
     End Sub
 

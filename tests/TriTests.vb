@@ -19,7 +19,7 @@ Public Class TriTests
         Assert.Equal("003", Tri.Version)
         Assert.Equal("actors\character\character assets\head.tri", Tri.SourcePath)
         Assert.Equal({3.0F, 4.0F, 5.0F}, {Tri.Vertices(1).X, Tri.Vertices(1).Y, Tri.Vertices(1).Z})
-        Assert.Equal(11.0F, Tri.ModifierVectices.Single.Z)
+        Assert.Equal(11.0F, Tri.ModifierVertices.Single.Z)
         Assert.Equal({0, 1, 2}, {CInt(Tri.Triangles.Single.P1), CInt(Tri.Triangles.Single.P2), CInt(Tri.Triangles.Single.P3)})
         Assert.Equal(3, Tri.UVMaps.Count)
         Assert.Equal(0.75F, Tri.UVMaps(2).U)
